@@ -1,0 +1,271 @@
+Option Strict On
+Option Explicit On
+Option Infer Off
+'******************************************************************************************
+'* CLASS NAME - frmAssociations     
+'* DESCRIPTION - 
+'* Association of RFID tag UIDs to user selected descriptions
+'******************************************************************************************
+Imports RenleTro.RFID.Impinj
+Imports RenleTro.RFID.EPCglobal
+
+Namespace Warehouse_Demo
+Public Class frmAssociations
+
+    Private WithEvents mRdrCtrl As LLRPControl
+    Private mDBMgr As DBManager
+    ''' <summary>
+    ''' This holds the associations keyed by TagUID, so they come back ordered by UID.
+    ''' </summary>
+    Private mTagAssociations As SortedList(Of String, TagAssociation)
+
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
+        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.Close()
+    End Sub
+
+    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
+        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.Close()
+    End Sub
+
+    Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
+        MyBase.OnLoad(e)
+
+        mDBMgr = DBManager.Instance
+        If Not mDBMgr.IsConnected Then mDBMgr.LoginExit(My.Settings.DBCredentials)
+
+        ' This re-check catches a failed login. Leaving here means the reader is never created, so
+        ' mRdrCtrl stays Nothing.
+        If Not mDBMgr.IsConnected Then
+            MessageBox.Show("Database Credentials file corrupt or missing", "Database Connection", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Close()
+            Exit Sub
+        End If
+
+        RefresTagListView()
+        mRdrCtrl = GridControl(My.Settings.ReaderGridId)
+        mRdrCtrl.Connect()
+        mRdrCtrl.PerformInventory(LLRPControl.CtrlState.ReadingTag, My.Settings.ReadTagsTimeoutMS, 0)
+        mRdrCtrl.Start()
+    End Sub
+
+    Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+        MyBase.OnFormClosing(e)
+
+        ' mRdrCtrl is Nothing when OnLoad closed the form after a failed database connection.
+        If Not mRdrCtrl Is Nothing Then
+            mRdrCtrl.PerformShutdown(LLRPControl.CtrlState.Stopped)
+        End If
+    End Sub
+
+    Private Sub RFIDTagsRead(ByVal sender As LLRPControl, ByVal nvTagList As List(Of LLRPControl.TagActivity)) Handles mRdrCtrl.TagsRead
+        Dim tagActivity As LLRPControl.TagActivity
+
+        ' ---------------------------------------------------------------------------------------------------
+        ' If some tags were read, update controls from UI Thread...
+        ' ---------------------------------------------------------------------------------------------------
+        If Me.InvokeRequired Then
+            ' BeginInvoke re-enters this same handler on the UI thread without blocking the
+            ' reader's thread, which then goes on with its work.
+            Me.BeginInvoke(New LLRPControl.RFIDTagsReadDelegate(AddressOf RFIDTagsRead), _
+                                                                New Object() {sender, nvTagList})
+        Else
+            If nvTagList.Count > 0 Then
+                ' Only the first tag of a batch is used. Setting the text fires TextChanged, which
+                ' enables or disables the association panel.
+                tagActivity = nvTagList.Item(0)
+                TagUidTextBox.Text = tagActivity.EPCTag.ToString()
+            End If
+        End If
+    End Sub
+
+    Private Sub ReaderStateChanged(ByVal sender As LLRPControl, ByVal NewState As LLRPControl.CtrlState) Handles mRdrCtrl.StatusChange
+        ' ---------------------------------------------------------------------------------------------------
+        ' UI Control events must be marshaled to the UI Thread...
+        ' ---------------------------------------------------------------------------------------------------
+        If Me.InvokeRequired Then
+            ' This is the same marshalling as for TagsRead, since reader state events may arrive
+            ' off the UI thread.
+            Me.BeginInvoke(New LLRPControl.StatusChangeDelegate(AddressOf ReaderStateChanged), _
+                                                                New Object() {sender, NewState})
+        Else
+            ' Only Idle and Stopped re-enable the Read Tag button, which starts disabled. Other
+            ' states leave its enabled state as it was.
+            Select Case NewState
+                Case LLRPControl.CtrlState.Inventory, LLRPControl.CtrlState.ReadingTag
+                    ReaderStatusLabel.Text = "Reader Busy..."
+                Case LLRPControl.CtrlState.Idle
+                    ReaderStatusLabel.Text = "Reader Ready..."
+                    ReadTagButton.Enabled = True
+                Case LLRPControl.CtrlState.Initializing
+                    ReaderStatusLabel.Text = "Initializing..."
+                Case LLRPControl.CtrlState.Faulted
+                    ReaderStatusLabel.Text = "Reader FAULTED..."
+                Case LLRPControl.CtrlState.Stopped
+                    ReaderStatusLabel.Text = "Reader Stopped..."
+                    ReadTagButton.Enabled = True
+            End Select
+        End If
+    End Sub
+
+    Private Sub ReadTagUID(sender As Object, e As EventArgs) Handles ReadTagButton.Click
+        UpdateButton.Visible = False
+
+        ' The same button starts a read when the reader is free and cancels it when busy. Clearing
+        ' the UID box also disables the association panel through TextChanged.
+        If Not mRdrCtrl.IsBusy Then
+            Dim bStarted As Boolean = mRdrCtrl.PerformTagRead(LLRPControl.CtrlState.ReadingTag)
+            ReadTagButton.Text = "Read Tag"
+        Else
+            TagUidTextBox.Text = ""
+            ReadTagButton.Text = "Cancelling..."
+            mRdrCtrl.CancelTagRead(LLRPControl.CtrlState.Idle)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The list is rebuilt from the database each time, and mTagAssociations is replaced.
+    ''' ItemActivate looks up entries in it by item text, so both must come from the same load.
+    ''' </summary>
+    Private Sub RefresTagListView()
+        TagListView.Items.Clear()
+        mTagAssociations = mDBMgr.TagAssociations
+
+        For Each tagAssociation As TagAssociation In mTagAssociations.Values
+            Dim li As New ListViewItem(tagAssociation.TagUID)
+            li.Name = tagAssociation.TagUID
+            li.SubItems.Add(tagAssociation.Description)
+            TagListView.Items.Add(li)
+        Next
+    End Sub
+
+    Private Sub lsvTagList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TagListView.SelectedIndexChanged
+        AssociatePanel.Enabled = True
+        Dim bFocused As Boolean = DescriptionTextBox.Focus()
+        ' Items added by RefresTagListView never get an image, so ImageIndex is -1 for any
+        ' selected item here.
+        If TagListView.SelectedItems.Count > 0 AndAlso TagListView.SelectedItems(0).ImageIndex = -1 Then
+            AssociateButton.Text = "Update"
+            DisassociateButton.Enabled = True
+        End If
+    End Sub
+
+    Private Sub lsvTagList_ItemActivate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TagListView.ItemActivate
+        Dim tagAssociation As TagAssociation
+
+        If TagListView.SelectedItems.Count = 1 Then
+            UpdateButton.Visible = True
+            ' The key is the item text, which RefresTagListView sets to the TagUID used as the
+            ' SortedList key.
+            tagAssociation = mTagAssociations(TagListView.SelectedItems(0).Text)
+            TagUidTextBox.Text = tagAssociation.TagUID
+            DescriptionTextBox.Text = tagAssociation.Description
+        Else
+            UpdateButton.Visible = False
+            TagUidTextBox.Text = ""
+            DescriptionTextBox.Text = ""
+        End If
+    End Sub
+
+    Private Sub btnDissociate_Click(sender As Object, e As EventArgs) Handles DisassociateButton.Click
+        If TagListView.SelectedItems.Count = 1 Then
+            Dim nIndex As Integer = TagListView.SelectedItems(0).Index
+            If MessageBox.Show(String.Concat("Are you sure that you wish to disconnect this tag from container ", _
+                                             TagListView.Items(nIndex).SubItems(1).Text, _
+                                             TagListView.Items(nIndex).Text), _
+                               "Dissociate Tag", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                ' The association is deleted by the item text, which is the TagUID, and the list
+                ' is then reloaded from the database.
+                mDBMgr.TagAssociationDelete(TagListView.Items(nIndex).Text)
+                RefresTagListView()
+            End If
+        Else
+            Dim res As DialogResult = MessageBox.Show("Please read a tag and open the container association dialog", _
+                                          "No Tag Selected", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End If
+    End Sub
+
+    Private Sub btnUpdate_Click(sender As Object, e As EventArgs) Handles UpdateButton.Click
+        If DescriptionTextBox.Text = "" Then
+            Dim Response As DialogResult = MessageBox.Show("Please provide a description for tagged containers", _
+                                            "Container Description", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
+        End If
+        ' A UID is accepted only when its length equals one of the two SGTIN-96 lengths. The box's
+        ' MaxLength of 32 caps what can be typed.
+        If (TagUidTextBox.TextLength <> TagAssociation.SGTIN96_EPC_LEN) AndAlso (TagUidTextBox.TextLength <> TagAssociation.SGTIN96_TID_LEN) Then
+            Dim Response As DialogResult = MessageBox.Show("Please read a tag prior to attempting to associate one", _
+                                                           "Tag Required", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+
+        Dim ta As New TagAssociation
+        ta.TagUID = TagUidTextBox.Text
+        ta.Description = DescriptionTextBox.Text
+
+        If Not mDBMgr.TagAssociationUpdate(ta) Then
+            Dim Response As DialogResult = MessageBox.Show("Tag association update failed, please try again", _
+                                          "Tag Association Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Else
+            RefresTagListView()
+        End If
+    End Sub
+
+    Private Sub btnAssociate_Click(sender As Object, e As EventArgs) Handles AssociateButton.Click
+        If DescriptionTextBox.Text = "" Then
+            Dim Response As DialogResult = MessageBox.Show("Please provide a description for tagged containers", _
+                                            "Container Description", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
+        End If
+        If (TagUidTextBox.TextLength <> TagAssociation.SGTIN96_EPC_LEN) AndAlso (TagUidTextBox.TextLength <> TagAssociation.SGTIN96_TID_LEN) Then
+            MessageBox.Show("Please read a tag prior to attempting to associate one", _
+                            "Tag Required", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+
+        Dim ta As New TagAssociation
+        ta.TagUID = TagUidTextBox.Text
+        ta.Description = DescriptionTextBox.Text
+
+        If Not mDBMgr.TagAssociationAdd(ta) Then
+            Dim Response As DialogResult = MessageBox.Show("Tag association failed, please try again", _
+                                          "Tag Association Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Else
+            Dim li As New ListViewItem(ta.TagUID)
+            li.Name = ta.TagUID
+            RefresTagListView()
+        End If
+    End Sub
+
+    Private Sub ValidateAssociation(sender As Object, e As EventArgs) Handles TagUidTextBox.TextChanged
+        ' This is the same length rule as the Associate and Update checks. Any other length,
+        ' including empty, keeps the panel disabled.
+        AssociatePanel.Enabled = (TagUidTextBox.TextLength = TagAssociation.SGTIN96_EPC_LEN) OrElse (TagUidTextBox.TextLength = TagAssociation.SGTIN96_TID_LEN)
+    End Sub
+
+    Private Sub txtTagUID_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles TagUidTextBox.Validating
+        ' This resets the caption that SelectedIndexChanged set to "Update" once focus leaves the
+        ' UID box.
+        AssociateButton.Text = "Associate"
+    End Sub
+
+    Private Sub btnClearAll_Click(sender As Object, e As EventArgs) Handles ClearAllButton.Click
+        Dim ta As TagAssociation = Nothing
+
+        ' DefaultButton2 makes No the default, so pressing Enter does not clear everything.
+        If MsgBox("Be careful, you are about to delete the association for ALL containers - continue ?", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "Clear All Tagassociations") = MsgBoxResult.Yes Then
+            Try
+                ' Rows are deleted one at a time. If an exception is thrown, earlier rows stay
+                ' deleted and the list view is not cleared.
+                For Each ta In mDBMgr.TagAssociationList
+                    Dim Res As Boolean = mDBMgr.TagAssociationDelete(ta.TagUID)
+                Next
+                TagListView.Items.Clear()
+            Catch ex As Exception
+                MsgBox(String.Concat("Clear all failed - ", ex.Message), MsgBoxStyle.OkOnly)
+            End Try
+        End If
+    End Sub
+End Class
+End Namespace

@@ -1,0 +1,184 @@
+Imports System.Threading
+
+Namespace Warehouse_Demo
+Partial Public Class frmSpeedway
+    Inherits System.Windows.Forms.Form
+
+    Protected Overrides Sub OnFormClosing(ByVal e As System.Windows.Forms.FormClosingEventArgs)
+        MyBase.OnFormClosing(e)
+        ' Reader exists only after the first ApplyReaderSettings call.
+        If (Not Reader Is Nothing) Then
+            Reader.Disconnect()
+        End If
+    End Sub
+
+    Private Sub HandleTagsRead(ByVal sender As LLRPControl, ByVal tags As List(Of LLRPControl.TagActivity))
+        If (Me.InvokeRequired) Then
+            Dim result As IAsyncResult = Me.BeginInvoke(New LLRPControl.RFIDTagsReadDelegate(AddressOf HandleTagsRead), sender, tags)
+        Else
+            ' The list is cleared before the null check, so a call with Nothing only empties it
+            ' and does not restart the timer. Every batch restarts the one-shot five-second timer,
+            ' so the list stays until five seconds pass with no reads.
+            ResultsListBox.Items.Clear()
+            If tags Is Nothing Then
+                Return
+            End If
+            Dim tagInfo As LLRPControl.TagActivity
+            For Each tagInfo In tags
+                Dim index As Integer = ResultsListBox.Items.Add(tagInfo.EPCTag.ToString())
+            Next
+            ' Set timer to clear the list after a pause
+            _pollTimer.Change(5000, Timeout.Infinite)
+        End If
+    End Sub
+
+    Private Sub HandleStatusChange(ByVal sender As LLRPControl, ByVal newState As LLRPControl.CtrlState)
+        ' Both statements belong to the single-line If, so Return runs only on the marshalled
+        ' path. Invoke blocks the reader's thread until the UI has handled the state.
+        If (Me.InvokeRequired) Then Me.Invoke(New LLRPControl.StatusChangeDelegate(AddressOf HandleStatusChange), sender, newState) : Return
+
+        Select Case newState
+            Case LLRPControl.CtrlState.Idle
+                ClearButton.Enabled = True
+                CountLabel.Text = "Idle"
+                RefreshButton.Enabled = True
+                ControlPanel.Enabled = True
+            Case LLRPControl.CtrlState.ReadingTag, LLRPControl.CtrlState.Inventory
+                CountLabel.Text = "Reading Tags..."
+            Case LLRPControl.CtrlState.Initializing
+                CountLabel.Text = "Being Configured..."
+            Case LLRPControl.CtrlState.Faulted
+                CountLabel.Text = "Faulted"
+            ' This shows the same text as Idle but locks the controls, where Idle re-enables them.
+            Case LLRPControl.CtrlState.Stopped
+                CountLabel.Text = "Idle"
+                RefreshButton.Enabled = False
+                ControlPanel.Enabled = False
+            Case Else
+                ' do nothing
+        End Select
+    End Sub
+
+    Private Sub OnConnectClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            CaptionLabel.Text = "" ' Clear any messages from an earlier attempt
+
+            ' Ping returns False when no reply arrives. Failures to send, such as an unresolvable
+            ' host, throw and land in the Catch.
+            If My.Computer.Network.Ping(HostTextBox.Text) Then
+                CaptionLabel.ForeColor = Color.Green
+                CaptionLabel.Text = "Reader found"
+            Else
+                CaptionLabel.ForeColor = Color.Red
+                CaptionLabel.Text = "Reader not found"
+            End If
+        Catch ex As Exception
+            CaptionLabel.ForeColor = Color.Red
+            CaptionLabel.Text = "Connection error"
+        End Try
+    End Sub
+    Private Sub OnClearClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        CaptionLabel.Text = ""
+    End Sub
+    Private Sub ApplyReaderSettings(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' The reader is built once from the host text, so later edits to HostTextBox do not reach
+        ' it.
+        If (Reader Is Nothing) Then
+            Reader = New LLRPControl(HostTextBox.Text)
+        End If
+
+        If (Reader.IsConnected) Then
+            Dim disconnected As Boolean = Reader.Disconnect()
+            ClearButton.Text = "Connect"
+        Else
+            ' The powers are saved before Connect, so they persist even if connecting throws. CInt
+            ' rounds half to even: 24.5 becomes 24 and 25.5 becomes 26.
+            My.Settings.Antenna1Power = CInt(Antenna1Power.Value)
+            My.Settings.Antenna2Power = CInt(Antenna2Power.Value)
+            My.Settings.Antenna3Power = CInt(Antenna3Power.Value)
+            My.Settings.Antenna4Power = CInt(Antenna4Power.Value)
+            Reader.Connect()
+            Reader.Configure(1, My.Settings.Antenna1Power)
+            Reader.ApplyConfiguration()
+        End If
+
+    End Sub
+    Private Sub OnStartStopClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' Reader is created only in ApplyReaderSettings, so clicking here before that throws
+        ' NullReferenceException.
+        If (Not (Reader.IsInventoryRunning)) Then
+            Reader.StartInventory()
+            RefreshButton.Text = "Stop"
+        Else
+            Reader.StopInventory()
+        End If
+    End Sub
+    Private Sub StartPolling(ByVal sender As System.Object)
+        ' This runs on a thread-pool thread as the timer callback. Stopping the timer keeps it
+        ' one-shot, and the list is cleared through BeginInvoke because controls must be touched
+        ' on the UI thread.
+        Dim bol_blink As Boolean = _pollTimer.Change(Timeout.Infinite, Timeout.Infinite)
+
+        Me.BeginInvoke(New LLRPControl.RFIDTagsReadDelegate(AddressOf HandleTagsRead), Nothing, Nothing)
+
+    End Sub
+    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        MyBase.OnLoad(e)
+
+        HostTextBox.Text = My.Settings.ReaderHost
+        ' Setting Value throws ArgumentOutOfRangeException if a saved power lies outside the
+        ' control's Minimum-Maximum range.
+        Antenna1Power.Value = CDec(My.Settings.Antenna1Power)
+        Antenna2Power.Value = CDec(My.Settings.Antenna2Power)
+        Antenna3Power.Value = CDec(My.Settings.Antenna3Power)
+        Antenna4Power.Value = CDec(My.Settings.Antenna4Power)
+        LocationTextBox.Text = My.Settings.ReaderLocation
+        ActiveCheckBox.Checked = My.Settings.AutoRun
+        ShowAntennaFlags(My.Settings.Direction)
+
+    End Sub
+
+    Private Sub ShowAntennaFlags(ByVal cod As Byte)
+        ' Each antenna has a two-bit field, and the box is ticked only when the pair reads binary
+        ' 10, so 11, 01 and 00 all untick it. Antenna 1 uses bits 7-6: &HA0 And &HC0 gives &H80,
+        ' so it is ticked.
+        If (cod And &HC0) = &H80 Then
+            Antenna1Enabled.Checked = True
+        Else
+            Antenna1Enabled.Checked = False
+        End If
+
+        ' Shift binds tighter than And, so this tests bits 5-4 of cod. For example, &H20 >> 2
+        ' gives &H08, so it is ticked.
+        If (cod >> 2 And &HC) = &H8 Then
+            Antenna2Enabled.Checked = True
+        Else
+            Antenna2Enabled.Checked = False
+        End If
+
+        If (cod >> 4 And &HC) = &H8 Then
+            Antenna3Enabled.Checked = True
+        Else
+            Antenna3Enabled.Checked = False
+        End If
+
+        If (cod >> 6 And &HC) = &H8 Then
+            Antenna4Enabled.Checked = True
+        Else
+            Antenna4Enabled.Checked = False
+        End If
+
+    End Sub
+    Private Sub ResetControls()
+        ResultsListBox.Items.Clear()
+        Antenna1Enabled.Checked = False
+        Antenna2Enabled.Checked = False
+        Antenna3Enabled.Checked = False
+        Antenna4Enabled.Checked = False
+        AntennaLed1.BackgroundImage = Nothing
+        AntennaLed2.BackgroundImage = Nothing
+        AntennaLed3.BackgroundImage = Nothing
+        AntennaLed4.BackgroundImage = Nothing
+    End Sub
+End Class
+End Namespace
