@@ -108,16 +108,16 @@ Public Module Misc
                 Tx.Commit()
                 Return True
             Catch ex As Exception
-                NLog(LogLevel.ErrorFatal, "CopyTable", ex)
+                NLog(LogLevel.Critical, "CopyTable", ex)
                 Try
                     Tx.Rollback()
                 Catch eex As Exception
-                    NLog(LogLevel.ErrorFatal, "CopyTable", eex)
+                    NLog(LogLevel.Critical, "CopyTable", eex)
                 End Try
             End Try
 
         Catch ex As Exception
-            NLog(LogLevel.ErrorFatal, "CopyTable", ex)
+            NLog(LogLevel.Critical, "CopyTable", ex)
         Finally
             ' Both connections are closed on return, even if they were open on entry.
             CloseConnection(Destination)
@@ -126,6 +126,17 @@ Public Module Misc
 
         Return False
     End Function
+
+    ''' <summary>
+    ''' Closes the connection when it is not already closed; a failure to close is logged.
+    ''' </summary>
+    Public Sub CloseConnection(Connection As IDbConnection)
+        Try
+            If Connection IsNot Nothing AndAlso Connection.State <> ConnectionState.Closed Then Connection.Close()
+        Catch ex As Exception
+            NLog(LogLevel.Error, "CloseConnection", ex)
+        End Try
+    End Sub
 
 End Module
 End Namespace

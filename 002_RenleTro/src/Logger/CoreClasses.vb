@@ -26,6 +26,10 @@ Namespace Logger
         ''' Configuration details, the least severe level.
         ''' </summary>
         Configuration
+        ''' <summary>
+        ''' Diagnostic detail such as the text of an executed command.
+        ''' </summary>
+        Debug
     End Enum
 End Namespace
 
