@@ -124,10 +124,34 @@ Namespace My
                 Me("CardMode") = value
             End Set
         End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("5000")>  _
+        Public Property ReadTagsTimeoutMS() As Integer
+            Get
+                Return CType(Me("ReadTagsTimeoutMS"),Integer)
+            End Get
+            Set
+                Me("ReadTagsTimeoutMS") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
+        Public Property ReaderMode() As Integer
+            Get
+                Return CType(Me("ReaderMode"),Integer)
+            End Get
+            Set
+                Me("ReaderMode") = value
+            End Set
+        End Property
     End Class
 End Namespace
 
-Namespace App.Singletons
+Namespace My
     
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute(),  _
      Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _

@@ -1,6 +1,7 @@
 Imports System.Data.SqlServerCe
 Imports System.IO
 Imports RenleTro.Logger
+Imports RenleTro
 
 Namespace Warehouse_Demo
 Public Class DBManager

@@ -3,6 +3,11 @@ Imports System.Drawing
 
 Namespace Warehouse_Demo
 Public Class TagAssociation
+    ''' <summary>Length in hex digits of a 96-bit EPC (SGTIN-96) read as a tag UID.</summary>
+    Public Const SGTIN96_EPC_LEN As Integer = 24
+    ''' <summary>Length in hex digits of a 96-bit TID read as a tag UID.</summary>
+    Public Const SGTIN96_TID_LEN As Integer = 24
+
     Public TagUID As String
     Public Description As String
 

@@ -69,7 +69,7 @@ Public Class SQLConnectionManager
         Logger.Log(Logger.LogLevel.Error, "Error fetching Data from DB: ({1}) from {0}", System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message)
         ' Only a SqlCeException is retried, once, after a pause of 100 to 499 ms. Other exceptions
         ' go to the outer handler without a retry.
-        Threading.Thread.Sleep(New Random().Next(100, 500))
+        System.Threading.Thread.Sleep(New Random().Next(100, 500))
         Try
           Dim tempCommand As SqlCeCommand = mSqlConnection.CreateCommand()
           tempCommand.CommandText = CmdText

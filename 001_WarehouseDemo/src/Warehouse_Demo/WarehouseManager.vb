@@ -177,7 +177,7 @@ Public Class WarehouseManager
             Catch ex As Exception
                 ' The loop keeps running after a fault; only the exit signal ends it.
                 SetState(CtrlState.Faulted)
-                Logger.LogMessage(Logger.LogLevel.Exception, "Exception: {0}", ex)
+                Logger.LogMessage(Logger.LogLevel.Error, "Exception: {0}", ex)
             End Try
         Loop Until Exiting = True
 

@@ -32,22 +32,21 @@ Public Class frmAssociations
     Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
         MyBase.OnLoad(e)
 
-        mDBMgr = DBManager.Instance
-        If Not mDBMgr.IsConnected Then mDBMgr.LoginExit(My.Settings.DBCredentials)
+        mDBMgr = DBManager.GetInstance()
+        If Not mDBMgr.IsOpen Then mDBMgr.OpenDatabase("Data Source=" & My.Settings.SQLDataSource)
 
         ' This re-check catches a failed login. Leaving here means the reader is never created, so
         ' mRdrCtrl stays Nothing.
-        If Not mDBMgr.IsConnected Then
+        If Not mDBMgr.IsOpen Then
             MessageBox.Show("Database Credentials file corrupt or missing", "Database Connection", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Close()
             Exit Sub
         End If
 
         RefresTagListView()
-        mRdrCtrl = GridControl(My.Settings.ReaderGridId)
+        mRdrCtrl = New LLRPControl(My.Settings.IPAddress)
         mRdrCtrl.Connect()
-        mRdrCtrl.PerformInventory(LLRPControl.CtrlState.ReadingTag, My.Settings.ReadTagsTimeoutMS, 0)
-        mRdrCtrl.Start()
+        mRdrCtrl.StartInventory(0, My.Settings.ReaderMode, My.Settings.ReadTagsTimeoutMS)
     End Sub
 
     Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
@@ -55,7 +54,7 @@ Public Class frmAssociations
 
         ' mRdrCtrl is Nothing when OnLoad closed the form after a failed database connection.
         If Not mRdrCtrl Is Nothing Then
-            mRdrCtrl.PerformShutdown(LLRPControl.CtrlState.Stopped)
+            mRdrCtrl.Disconnect()
         End If
     End Sub
 
@@ -114,13 +113,13 @@ Public Class frmAssociations
 
         ' The same button starts a read when the reader is free and cancels it when busy. Clearing
         ' the UID box also disables the association panel through TextChanged.
-        If Not mRdrCtrl.IsBusy Then
-            Dim bStarted As Boolean = mRdrCtrl.PerformTagRead(LLRPControl.CtrlState.ReadingTag)
+        If Not mRdrCtrl.IsInventoryRunning Then
+            Dim bStarted As Boolean = mRdrCtrl.StartInventory(0, My.Settings.ReaderMode, My.Settings.ReadTagsTimeoutMS)
             ReadTagButton.Text = "Read Tag"
         Else
             TagUidTextBox.Text = ""
             ReadTagButton.Text = "Cancelling..."
-            mRdrCtrl.CancelTagRead(LLRPControl.CtrlState.Idle)
+            mRdrCtrl.StopInventory()
         End If
     End Sub
 
@@ -130,7 +129,7 @@ Public Class frmAssociations
     ''' </summary>
     Private Sub RefresTagListView()
         TagListView.Items.Clear()
-        mTagAssociations = mDBMgr.TagAssociations
+        mTagAssociations = mDBMgr.GetTagAssociationList()
 
         For Each tagAssociation As TagAssociation In mTagAssociations.Values
             Dim li As New ListViewItem(tagAssociation.TagUID)
@@ -177,7 +176,7 @@ Public Class frmAssociations
                                "Dissociate Tag", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                 ' The association is deleted by the item text, which is the TagUID, and the list
                 ' is then reloaded from the database.
-                mDBMgr.TagAssociationDelete(TagListView.Items(nIndex).Text)
+                mDBMgr.DeleteTagAssociation(TagListView.Items(nIndex).Text)
                 RefresTagListView()
             End If
         Else
@@ -204,7 +203,7 @@ Public Class frmAssociations
         ta.TagUID = TagUidTextBox.Text
         ta.Description = DescriptionTextBox.Text
 
-        If Not mDBMgr.TagAssociationUpdate(ta) Then
+        If Not mDBMgr.UpdateTagAssociation(ta) Then
             Dim Response As DialogResult = MessageBox.Show("Tag association update failed, please try again", _
                                           "Tag Association Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
@@ -228,7 +227,7 @@ Public Class frmAssociations
         ta.TagUID = TagUidTextBox.Text
         ta.Description = DescriptionTextBox.Text
 
-        If Not mDBMgr.TagAssociationAdd(ta) Then
+        If Not mDBMgr.AddAssociation(ta) Then
             Dim Response As DialogResult = MessageBox.Show("Tag association failed, please try again", _
                                           "Tag Association Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
@@ -258,8 +257,8 @@ Public Class frmAssociations
             Try
                 ' Rows are deleted one at a time. If an exception is thrown, earlier rows stay
                 ' deleted and the list view is not cleared.
-                For Each ta In mDBMgr.TagAssociationList
-                    Dim Res As Boolean = mDBMgr.TagAssociationDelete(ta.TagUID)
+                For Each ta In mDBMgr.GetTagAssociations()
+                    Dim Res As Boolean = mDBMgr.DeleteTagAssociation(ta.TagUID)
                 Next
                 TagListView.Items.Clear()
             Catch ex As Exception

@@ -50,13 +50,14 @@ Partial Public Class frmMain
 
         FooterLabel.Top = Me.Height - FooterLabel.Height - FooterLabel.Padding.Bottom - FooterLabel.Padding.Top - (FooterLabel.Height / 2)
 
-        Me._database = New LLRPControl()
+        Me._database = DBManager.GetInstance()
+        Me._database.OpenDatabase("Data Source=" & My.Settings.SQLDataSource)
 
         ' The timer runs only if the connection came up during load.
-        RefreshTimer.Enabled = Me._database.Connected
-        If Me._database.Connected Then
+        RefreshTimer.Enabled = Me._database.IsOpen
+        If Me._database.IsOpen Then
             ' Read only from a connected instance; otherwise the field keeps its previous value.
-            Me._associations = Me._database.DecayedTagRemovalTime
+            Me._associations = Me._database.GetTagAssociationList()
         End If
 
 
@@ -74,8 +75,8 @@ Partial Public Class frmMain
         ' loading.
         If ((Not Me._database Is Nothing)) Then
             ' Disconnect is called only on a live connection.
-            If (Me._database.Connected) Then
-                Call Me._database.Disconnect()
+            If (Me._database.IsOpen) Then
+                Call Me._database.CloseDatabase()
             End If
         End If
 

@@ -17,11 +17,10 @@ Partial Public Class frmMain
 
 #Region " Declares "
 
-    Private Property ReaderControl As LLRPControl
 #End Region
 
 #Region " Event Handlers "
-    Private Sub OnSpeedwayButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnSpeedwayButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SecondMenuItem.Click
         If (ReaderControl IsNot Nothing) Then
             Call PrimaryButton.PerformClick()
         End If
@@ -32,35 +31,35 @@ Partial Public Class frmMain
 
         Try
             If (_database IsNot Nothing) Then
-                Call _database.Dispose()
+                Call _database.CloseDatabase()
             End If
-            ' The database is reopened after the dialog closes, so My.Settings.DatabaseFile is
+            ' The database is reopened after the dialog closes, so My.Settings.SQLDataSource is
             ' read as it stands at that moment.
             _database = DBManager.GetInstance()
-            Call _database.Open(My.Settings.DatabaseFile)
+            Call _database.OpenDatabase("Data Source=" & My.Settings.SQLDataSource)
 
-            RefreshTimer.Enabled = (If(_database.ContainsAssociation, 1, 0) = ResourceBlob.ReadInt32(3124))
-            ' With no associations in the database, _associations keeps its previous value.
-            If (_database.ContainsAssociation) Then
-                _associations = _database.GetAssociations()
+            RefreshTimer.Enabled = (If(_database.IsOpen, 1, 0) = ResourceBlob.ReadInt32(3124))
+            ' With the database not open, _associations keeps its previous value.
+            If (_database.IsOpen) Then
+                _associations = _database.GetTagAssociationList()
             End If
         Catch ex As Exception
         End Try
     End Sub
 
-    Private Sub DisconnectReader(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DisconnectReader(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrimaryButton.Click
         Try
             DetailLabel.Text = ResourceStrings.ReadString(4336)
             ' Forces a repaint so the status text is visible before the shutdown calls run.
             Call DetailLabel.Refresh()
 
             If (ReaderControl.IsConnected()) Then
-                Dim _stopped As Boolean = ReaderControl.Shutdown(ResourceBlob.ReadInt32(3128))
+                Dim _stopped As Boolean = ReaderControl.Disconnect(ResourceBlob.ReadInt32(3128))
                 ReaderControl = Nothing
             Else
-                ' If Shutdown throws here, the error is ignored and ReaderControl stays set.
+                ' If Disconnect throws here, the error is ignored and ReaderControl stays set.
                 Try
-                    Dim _stoppedAnyway As Boolean = ReaderControl.Shutdown(ResourceBlob.ReadInt32(3132))
+                    Dim _stoppedAnyway As Boolean = ReaderControl.Disconnect(ResourceBlob.ReadInt32(3132))
                     ReaderControl = Nothing
                 Catch ex As Exception
                 End Try
@@ -78,7 +77,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub OnTagsRead(ByVal sender As LLRPControl, ByVal tagsRead As List(Of LLRPControl.TagActivity))
+    Private Sub OnTagsRead(ByVal sender As LLRPControl, ByVal tagsRead As List(Of LLRPControl.TagActivity)) Handles ReaderControl.TagsRead
         Dim _copy As List(Of LLRPControl.TagActivity)
         Try
             ' Reader events arrive off the UI thread. The call is queued onto the UI thread and
@@ -102,7 +101,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub OnStatusChanged(ByVal sender As LLRPControl, ByVal status As LLRPControl.CtrlState)
+    Private Sub OnStatusChanged(ByVal sender As LLRPControl, ByVal status As LLRPControl.CtrlState) Handles ReaderControl.StatusChange
         If Me.InvokeRequired() Then
             ' This event is on another thread. Call this method on the UI thread.
             Dim d As New LLRPControl.StatusChangeDelegate(AddressOf OnStatusChanged)
@@ -131,7 +130,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub ShowMessage(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ShowMessage(ByVal sender As Object, ByVal e As System.EventArgs) Handles ThirdMenuItem.Click
         Try
             CountLabel.Text = ResourceStrings.ReadString(4304)
         Catch ex As Exception
@@ -139,7 +138,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub EditAssociations(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub EditAssociations(ByVal sender As Object, ByVal e As System.EventArgs) Handles FourthMenuItem.Click
         If (ReaderControl IsNot Nothing) Then
             Call PrimaryButton.PerformClick()
         End If
@@ -148,61 +147,62 @@ Partial Public Class frmMain
             Call _reportDlg.ShowDialog()
         End Using
 
-        ' As after reader setup, the list is replaced only when associations exist.
-        If (_database.ContainsAssociation) Then
-            _associations = _database.GetAssociations()
+        ' As after reader setup, the list is replaced only when the database is open.
+        If (_database.IsOpen) Then
+            _associations = _database.GetTagAssociationList()
         End If
     End Sub
 
-    Private Sub ToggleInfoLabel(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToggleInfoLabel(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
         FooterLabel.Visible = (If(FooterLabel.Visible, 1, 0) = ResourceBlob.ReadInt32(3196))
     End Sub
 
-    Private Sub LoadWarehouse(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LoadWarehouse(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecondButton.Click
         ' Product state and shelf pictures are cleared before reading starts, so no image from an
         ' earlier session remains.
-        Call _warehouse.ResetProducts()
+        Call _warehouse.Clear()
         Call ClearShelves()
+        Call _warehouse.Start()
         If (ReaderControl Is Nothing) Then
             Dim _initialized As Boolean = InitReader()
         End If
 
         If (Not ReaderControl.IsConnected()) Then
-            Call ReaderControl.ConnectReader()
+            Call ReaderControl.Connect()
 
             ' Antenna settings are applied again on every new connection.
-            Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3200), My.Settings.Antenna1Power, ResourceBlob.ReadInt32(3204))
-            Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3208), My.Settings.Antenna2Power, ResourceBlob.ReadInt32(3212))
-            Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3216), My.Settings.Antenna3Power, ResourceBlob.ReadInt32(3220))
-            Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3224), My.Settings.Antenna4Power, ResourceBlob.ReadInt32(3228))
-
-            Call ReaderControl.StartInventory(ResourceBlob.ReadInt32(3232))
-            DetailLabel.Text = ResourceStrings.ReadString(5126)
-            SecondButton.Enabled = (ResourceBlob.ReadInt32(3236) <> 0)
-            PrimaryButton.Enabled = (ResourceBlob.ReadInt32(3240) <> 0)
+            Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3200), My.Settings.Ant1Power_dBm, ResourceBlob.ReadInt32(3204))
+            Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3208), My.Settings.Ant2Power_dBm, ResourceBlob.ReadInt32(3212))
+            Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3216), My.Settings.Ant3Power_dBm, ResourceBlob.ReadInt32(3220))
+            Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3224), My.Settings.Ant4Power_dBm, ResourceBlob.ReadInt32(3228))
         End If
+
+        Call ReaderControl.StartInventory(ResourceBlob.ReadInt32(3232))
+        DetailLabel.Text = ResourceStrings.ReadString(5126)
+        SecondButton.Enabled = (ResourceBlob.ReadInt32(3236) <> 0)
+        PrimaryButton.Enabled = (ResourceBlob.ReadInt32(3240) <> 0)
     End Sub
 #End Region
 
 #Region " Worker Methods "
     Public Function InitReader() As Boolean
         ' An existing ReaderControl is reused. Only a missing one is built from
-        ' My.Settings.ReaderHostName.
+        ' My.Settings.IPAddress.
         If (ReaderControl Is Nothing) Then
-            ReaderControl = New LLRPControl(My.Settings.ReaderHostName)
+            ReaderControl = New LLRPControl(My.Settings.IPAddress)
         End If
-        Call ReaderControl.ConnectReader()
+        Call ReaderControl.Connect()
 
-        Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3244), My.Settings.Antenna1Power, ResourceBlob.ReadInt32(3248))
-        Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3252), My.Settings.Antenna2Power, ResourceBlob.ReadInt32(3256))
-        Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3260), My.Settings.Antenna3Power, ResourceBlob.ReadInt32(3264))
-        Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3268), My.Settings.Antenna4Power, ResourceBlob.ReadInt32(3272))
+        Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3244), My.Settings.Ant1Power_dBm, ResourceBlob.ReadInt32(3248))
+        Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3252), My.Settings.Ant2Power_dBm, ResourceBlob.ReadInt32(3256))
+        Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3260), My.Settings.Ant3Power_dBm, ResourceBlob.ReadInt32(3264))
+        Call ReaderControl.SetAntennaProperties(ResourceBlob.ReadInt32(3268), My.Settings.Ant4Power_dBm, ResourceBlob.ReadInt32(3272))
 
-        Call ReaderControl.EnableAntennas()
+        Call ReaderControl.ApplyConfiguration()
     End Function
 #End Region
 
-    Private Sub OnIdleTick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnIdleTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
         Try
         Catch ex As Exception
         End Try
@@ -217,7 +217,7 @@ Partial Public Class frmMain
         For Each tag In tagsRead
             epc = tag.EPCTag.ToString()
             If (_associations.ContainsKey(epc)) Then
-                Call _warehouse.ReportTag(_associations(epc), tag.Antenna)
+                Call _warehouse.UpdateTag(_associations(epc), tag.Antenna)
             End If
         Next
     End Sub

@@ -9,15 +9,15 @@ Partial Class frmSpeedway
     ''' dialog stays open and never reports OK.
     ''' </summary>
     Private Sub OnConfirmClicked(sender As Object, e As System.EventArgs) Handles ConfirmButton.Click
-        My.Settings.ReaderHost = HostTextBox.Text
+        My.Settings.IPAddress = HostTextBox.Text
         ' NumericUpDown.Value is a Decimal, and the setting holds a Double, so each power needs an
         ' explicit conversion.
-        My.Settings.Antenna1Power = CDbl(Antenna1Power.Value)
-        My.Settings.Antenna2Power = CDbl(Antenna2Power.Value)
-        My.Settings.Antenna3Power = CDbl(Antenna3Power.Value)
-        My.Settings.Antenna4Power = CDbl(Antenna4Power.Value)
-        My.Settings.Location = LocationTextBox.Text
-        My.Settings.Active = ActiveCheckBox.Checked
+        My.Settings.Ant1Power_dBm = CDbl(Antenna1Power.Value)
+        My.Settings.Ant2Power_dBm = CDbl(Antenna2Power.Value)
+        My.Settings.Ant3Power_dBm = CDbl(Antenna3Power.Value)
+        My.Settings.Ant4Power_dBm = CDbl(Antenna4Power.Value)
+        My.Settings.SQLDataSource = LocationTextBox.Text
+        My.Settings.CardMode = ActiveCheckBox.Checked
         ' Without Save, the assigned values last only for this run.
         My.Settings.Save()
         Me.DialogResult = System.Windows.Forms.DialogResult.OK

@@ -12,7 +12,7 @@ Partial Public Class frmSpeedway
         End If
     End Sub
 
-    Private Sub HandleTagsRead(ByVal sender As LLRPControl, ByVal tags As List(Of LLRPControl.TagActivity))
+    Private Sub HandleTagsRead(ByVal sender As LLRPControl, ByVal tags As List(Of LLRPControl.TagActivity)) Handles Reader.TagsRead
         If (Me.InvokeRequired) Then
             Dim result As IAsyncResult = Me.BeginInvoke(New LLRPControl.RFIDTagsReadDelegate(AddressOf HandleTagsRead), sender, tags)
         Else
@@ -32,7 +32,7 @@ Partial Public Class frmSpeedway
         End If
     End Sub
 
-    Private Sub HandleStatusChange(ByVal sender As LLRPControl, ByVal newState As LLRPControl.CtrlState)
+    Private Sub HandleStatusChange(ByVal sender As LLRPControl, ByVal newState As LLRPControl.CtrlState) Handles Reader.StatusChange
         ' Both statements belong to the single-line If, so Return runs only on the marshalled
         ' path. Invoke blocks the reader's thread until the UI has handled the state.
         If (Me.InvokeRequired) Then Me.Invoke(New LLRPControl.StatusChangeDelegate(AddressOf HandleStatusChange), sender, newState) : Return
@@ -59,7 +59,7 @@ Partial Public Class frmSpeedway
         End Select
     End Sub
 
-    Private Sub OnConnectClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnConnectClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResetButton.Click
         Try
             CaptionLabel.Text = "" ' Clear any messages from an earlier attempt
 
@@ -77,10 +77,10 @@ Partial Public Class frmSpeedway
             CaptionLabel.Text = "Connection error"
         End Try
     End Sub
-    Private Sub OnClearClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnClearClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles HostTextBox.TextChanged
         CaptionLabel.Text = ""
     End Sub
-    Private Sub ApplyReaderSettings(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ApplyReaderSettings(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClearButton.Click
         ' The reader is built once from the host text, so later edits to HostTextBox do not reach
         ' it.
         If (Reader Is Nothing) Then
@@ -91,19 +91,23 @@ Partial Public Class frmSpeedway
             Dim disconnected As Boolean = Reader.Disconnect()
             ClearButton.Text = "Connect"
         Else
-            ' The powers are saved before Connect, so they persist even if connecting throws. CInt
-            ' rounds half to even: 24.5 becomes 24 and 25.5 becomes 26.
-            My.Settings.Antenna1Power = CInt(Antenna1Power.Value)
-            My.Settings.Antenna2Power = CInt(Antenna2Power.Value)
-            My.Settings.Antenna3Power = CInt(Antenna3Power.Value)
-            My.Settings.Antenna4Power = CInt(Antenna4Power.Value)
+            ' The powers are saved before Connect, so they persist even if connecting throws. CDbl
+            ' keeps a fractional power such as 25.5.
+            My.Settings.Ant1Power_dBm = CDbl(Antenna1Power.Value)
+            My.Settings.Ant2Power_dBm = CDbl(Antenna2Power.Value)
+            My.Settings.Ant3Power_dBm = CDbl(Antenna3Power.Value)
+            My.Settings.Ant4Power_dBm = CDbl(Antenna4Power.Value)
             Reader.Connect()
-            Reader.Configure(1, My.Settings.Antenna1Power)
+            ClearButton.Text = "Disconnect"
+            Reader.SetAntennaProperties(1, My.Settings.Ant1Power_dBm)
+            Reader.SetAntennaProperties(2, My.Settings.Ant2Power_dBm)
+            Reader.SetAntennaProperties(3, My.Settings.Ant3Power_dBm)
+            Reader.SetAntennaProperties(4, My.Settings.Ant4Power_dBm)
             Reader.ApplyConfiguration()
         End If
 
     End Sub
-    Private Sub OnStartStopClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnStartStopClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshButton.Click
         ' Reader is created only in ApplyReaderSettings, so clicking here before that throws
         ' NullReferenceException.
         If (Not (Reader.IsInventoryRunning)) Then
@@ -125,44 +129,41 @@ Partial Public Class frmSpeedway
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         MyBase.OnLoad(e)
 
-        HostTextBox.Text = My.Settings.ReaderHost
+        HostTextBox.Text = My.Settings.IPAddress
         ' Setting Value throws ArgumentOutOfRangeException if a saved power lies outside the
         ' control's Minimum-Maximum range.
-        Antenna1Power.Value = CDec(My.Settings.Antenna1Power)
-        Antenna2Power.Value = CDec(My.Settings.Antenna2Power)
-        Antenna3Power.Value = CDec(My.Settings.Antenna3Power)
-        Antenna4Power.Value = CDec(My.Settings.Antenna4Power)
-        LocationTextBox.Text = My.Settings.ReaderLocation
-        ActiveCheckBox.Checked = My.Settings.AutoRun
-        ShowAntennaFlags(My.Settings.Direction)
+        Antenna1Power.Value = CDec(My.Settings.Ant1Power_dBm)
+        Antenna2Power.Value = CDec(My.Settings.Ant2Power_dBm)
+        Antenna3Power.Value = CDec(My.Settings.Ant3Power_dBm)
+        Antenna4Power.Value = CDec(My.Settings.Ant4Power_dBm)
+        LocationTextBox.Text = My.Settings.SQLDataSource
+        ActiveCheckBox.Checked = My.Settings.CardMode
+        ShowAntennaFlags(My.Settings.Antennas)
 
     End Sub
 
     Private Sub ShowAntennaFlags(ByVal cod As Byte)
-        ' Each antenna has a two-bit field, and the box is ticked only when the pair reads binary
-        ' 10, so 11, 01 and 00 all untick it. Antenna 1 uses bits 7-6: &HA0 And &HC0 gives &H80,
-        ' so it is ticked.
-        If (cod And &HC0) = &H80 Then
+        ' Each antenna has one bit, as OnSendOptionsClicked saves them: antenna 1 is 1, 2 is 2, 3
+        ' is 4 and 4 is 8, so 5 ticks antennas 1 and 3.
+        If (cod And 1) <> 0 Then
             Antenna1Enabled.Checked = True
         Else
             Antenna1Enabled.Checked = False
         End If
 
-        ' Shift binds tighter than And, so this tests bits 5-4 of cod. For example, &H20 >> 2
-        ' gives &H08, so it is ticked.
-        If (cod >> 2 And &HC) = &H8 Then
+        If (cod And 2) <> 0 Then
             Antenna2Enabled.Checked = True
         Else
             Antenna2Enabled.Checked = False
         End If
 
-        If (cod >> 4 And &HC) = &H8 Then
+        If (cod And 4) <> 0 Then
             Antenna3Enabled.Checked = True
         Else
             Antenna3Enabled.Checked = False
         End If
 
-        If (cod >> 6 And &HC) = &H8 Then
+        If (cod And 8) <> 0 Then
             Antenna4Enabled.Checked = True
         Else
             Antenna4Enabled.Checked = False

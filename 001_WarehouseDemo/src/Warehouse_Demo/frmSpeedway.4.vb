@@ -5,7 +5,7 @@ Namespace Warehouse_Demo
 Partial Public Class frmSpeedway
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnApplyClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnApplyClicked(ByVal sender As Object, ByVal e As EventArgs) Handles SaveButton.Click
         ' Connect only when no connection is open, and disconnect at the end, so the reader is
         ' left in the state it was found.
         Dim wasDisconnected As Boolean = (Reader.IsConnected = False)
@@ -13,15 +13,19 @@ Partial Public Class frmSpeedway
             Me.Reader.Connect(3000)
         End If
 
-        ' CInt rounds a fractional Decimal to the nearest even integer.
-        My.Settings.Antenna1Power = CInt(Me.Antenna1Power.Value)
-        My.Settings.Antenna2Power = CInt(Me.Antenna2Power.Value)
-        My.Settings.Antenna3Power = CInt(Me.Antenna3Power.Value)
-        My.Settings.Antenna4Power = CInt(Me.Antenna4Power.Value)
+        ' CDbl keeps a fractional power such as 25.5; the restarted ROSpec carries the new powers.
+        My.Settings.Ant1Power_dBm = CDbl(Me.Antenna1Power.Value)
+        My.Settings.Ant2Power_dBm = CDbl(Me.Antenna2Power.Value)
+        My.Settings.Ant3Power_dBm = CDbl(Me.Antenna3Power.Value)
+        My.Settings.Ant4Power_dBm = CDbl(Me.Antenna4Power.Value)
+        Me.Reader.SetAntennaProperties(1, My.Settings.Ant1Power_dBm)
+        Me.Reader.SetAntennaProperties(2, My.Settings.Ant2Power_dBm)
+        Me.Reader.SetAntennaProperties(3, My.Settings.Ant3Power_dBm)
+        Me.Reader.SetAntennaProperties(4, My.Settings.Ant4Power_dBm)
 
-        If Me.Reader.StopROSpec() Then
+        If Me.Reader.StopInventory() Then
             Me.Reader.DeleteROSpec()
-            Me.Reader.StartROSpec(0, My.Settings.ReaderMode, 1)
+            Me.Reader.StartInventory(0, My.Settings.ReaderMode)
         End If
 
         ' Settings are saved whether or not the reader was restarted.
@@ -31,18 +35,18 @@ Partial Public Class frmSpeedway
         End If
     End Sub
 
-    Private Sub OnStopClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnStopClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ImportButton.Click
         Dim wasDisconnected As Boolean = (Reader.IsConnected = False)
         If wasDisconnected Then
             Dim connected As Boolean = Reader.Connect(3000)
         End If
-        Reader.StopROSpec()
+        Reader.StopInventory()
         If wasDisconnected Then
             Reader.Disconnect(3000)
         End If
     End Sub
 
-    Private Sub OnSendOptionsClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnSendOptionsClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ExportButton.Click
         Dim antennas As Byte
         Dim wasDisconnected As Boolean = (Reader.IsConnected = False)
         If wasDisconnected Then
@@ -63,31 +67,31 @@ Partial Public Class frmSpeedway
         If Antenna4Enabled.Checked Then
             antennas = CByte(antennas + 8)
         End If
-        My.Settings.AntennaMask = antennas
+        My.Settings.Antennas = antennas
 
         ' The old spec is deleted and a new one started only if the stop succeeds. Otherwise the
         ' mask is saved in settings but not sent.
-        If Me.Reader.StopROSpec() Then
+        If Me.Reader.StopInventory() Then
             Me.Reader.DeleteROSpec()
-            Me.Reader.StartROSpec(antennas, My.Settings.ReaderMode, 1)
+            Me.Reader.StartInventory(antennas, My.Settings.ReaderMode)
         End If
         If wasDisconnected Then
             Me.Reader.Disconnect(3000)
         End If
     End Sub
 
-    Private Sub OnReadStatusClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnReadStatusClicked(ByVal sender As Object, ByVal e As EventArgs) Handles PrintButton.Click
         Dim wasDisconnected As Boolean = (Reader.IsConnected = False)
         If wasDisconnected Then
             Dim connected As Boolean = Reader.Connect(3000)
         End If
-        Dim status As Boolean = Reader.StopROSpec()
+        Dim status As Boolean = Reader.StopInventory()
         If wasDisconnected Then
             Reader.Disconnect(3000)
         End If
     End Sub
 
-    Private Sub OnLoadFileClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnLoadFileClicked(ByVal sender As Object, ByVal e As EventArgs) Handles HelpButton.Click
         Try
             FileDialog.ShowDialog()
             LocationTextBox.Text = FileDialog.FileName

@@ -6,7 +6,7 @@ Namespace Logger
     ''' Writes one line per call (time, level, text) to RenleTro.log in the user's local
     ''' application data folder (~/.local/share/RenleTro/RenleTro.log under Mono on Linux).
     ''' </summary>
-    Public Module Logger
+    Public Module LogWriter
         Private ReadOnly mLock As New Object()
 
         Public ReadOnly Property LogFile As String
