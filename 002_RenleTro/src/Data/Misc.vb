@@ -10,7 +10,7 @@ Public Module Misc
         Try
             Dim TimeOutString As String = "Connect Timeout=" & ConnectionTimeout.ToString()
             If Regex.IsMatch(SqlConnectionString, "Connect Timeout\s*=\s*[0-9]*", RegexOptions.IgnoreCase) Then
-                Return Regex.Replace(SqlConnectionString, "Connect Timeout\s*=\s*[0-9]*", TimeOutString)
+                Return Regex.Replace(SqlConnectionString, "Connect Timeout\s*=\s*[0-9]*", TimeOutString, RegexOptions.IgnoreCase)
             Else
                 ' Trailing semicolons and spaces are trimmed to avoid ";;"; "Data Source=x; " with
                 ' 30 becomes "Data Source=x;Connect Timeout=30".

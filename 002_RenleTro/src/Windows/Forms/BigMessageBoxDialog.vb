@@ -23,20 +23,24 @@ Namespace Windows.Forms
             Font = New Font(FontFamily.GenericSansSerif, 18.0F)
             If (options And MessageBoxOptions.RtlReading) <> 0 Then RightToLeft = RightToLeft.Yes
 
-            Dim layout As New TableLayoutPanel() With {.AutoSize = True, .ColumnCount = 2, .Padding = New Padding(16)}
+            ' One column: the icon and text in a row above the buttons, so the button row takes the
+            ' width it needs (a panel spanning two auto-sized columns wraps its buttons under Mono).
+            Dim layout As New TableLayoutPanel() With {.AutoSize = True, .ColumnCount = 1, .Padding = New Padding(16)}
+            Dim top As New FlowLayoutPanel() With {.AutoSize = True, .WrapContents = False}
             Dim iconImage As Icon = IconFor(icon)
             If iconImage IsNot Nothing Then
-                layout.Controls.Add(New PictureBox() With {.Image = iconImage.ToBitmap(), .Size = New Size(48, 48), .SizeMode = PictureBoxSizeMode.Zoom}, 0, 0)
+                top.Controls.Add(New PictureBox() With {.Image = iconImage.ToBitmap(), .Size = New Size(48, 48), .SizeMode = PictureBoxSizeMode.Zoom})
             End If
             Dim message As New Label() With {.Text = text, .AutoSize = True, .MaximumSize = New Size(900, 0), .Margin = New Padding(12)}
             If (options And MessageBoxOptions.RightAlign) <> 0 Then message.TextAlign = ContentAlignment.TopRight
-            layout.Controls.Add(message, 1, 0)
+            top.Controls.Add(message)
+            layout.Controls.Add(top, 0, 0)
 
             mButtonPanel.AutoSize = True
+            mButtonPanel.WrapContents = False
             mButtonPanel.FlowDirection = FlowDirection.RightToLeft
-            mButtonPanel.Dock = DockStyle.Fill
+            mButtonPanel.Anchor = AnchorStyles.Right
             layout.Controls.Add(mButtonPanel, 0, 1)
-            layout.SetColumnSpan(mButtonPanel, 2)
             Controls.Add(layout)
 
             Dim results As DialogResult() = ResultsFor(buttons)
