@@ -162,7 +162,6 @@ Namespace Warehouse_Demo
         Public Function Disconnect(Optional ByVal TimeoutMS As Integer = 3000) As Boolean
             If _client Is Nothing Then Return False
             If _running Then StopInventory()
-            Send(Msg(CLOSE_CONNECTION))
             Dim c As TcpClient
             SyncLock _stateLock
                 c = _client
@@ -170,6 +169,7 @@ Namespace Warehouse_Demo
                 _running = False
             End SyncLock
             If c Is Nothing Then Return False   ' lost meanwhile; the receive thread reported it
+            Send(Msg(CLOSE_CONNECTION))
             SyncLock _sendLock
                 _stream = Nothing
             End SyncLock

@@ -96,6 +96,7 @@ Public Class frmAssociations
                     ReaderStatusLabel.Text = "Reader Busy..."
                 Case LLRPControl.CtrlState.Idle
                     ReaderStatusLabel.Text = "Reader Ready..."
+                    ReadTagButton.Text = "Read Tag"
                     ReadTagButton.Enabled = True
                 Case LLRPControl.CtrlState.Initializing
                     ReaderStatusLabel.Text = "Initializing..."
@@ -143,9 +144,8 @@ Public Class frmAssociations
         AssociatePanel.Enabled = True
         Dim bFocused As Boolean = DescriptionTextBox.Focus()
         ' Items added by RefresTagListView never get an image, so ImageIndex is -1 for any
-        ' selected item here.
+        ' selected item here. Updating is UpdateButton's job, so the Associate caption stays.
         If TagListView.SelectedItems.Count > 0 AndAlso TagListView.SelectedItems(0).ImageIndex = -1 Then
-            AssociateButton.Text = "Update"
             DisassociateButton.Enabled = True
         End If
     End Sub
@@ -244,8 +244,7 @@ Public Class frmAssociations
     End Sub
 
     Private Sub txtTagUID_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles TagUidTextBox.Validating
-        ' This resets the caption that SelectedIndexChanged set to "Update" once focus leaves the
-        ' UID box.
+        ' This keeps the Associate caption once focus leaves the UID box.
         AssociateButton.Text = "Associate"
     End Sub
 
