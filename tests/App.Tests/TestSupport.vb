@@ -74,7 +74,12 @@ Friend Class ReaderStandIn
                                                      If e.Data IsNot Nothing Then SyncLock mLines : mLines.Add(e.Data) : End SyncLock
                                                  End Sub
         mProcess.BeginOutputReadLine()
-        If Not WaitFor("listening") Then Throw New Exception("the reader stand-in did not start")
+        Try
+            If Not WaitFor("listening") Then Throw New Exception("the reader stand-in did not start")
+        Catch
+            If Not mProcess.HasExited Then mProcess.Kill()
+            Throw
+        End Try
     End Sub
 
     ''' <summary>Rewrites the tags file: "EPC antenna" lines, read again by the stand-in each cycle.</summary>
