@@ -115,6 +115,7 @@ Partial Public Class frmSpeedway
             RefreshButton.Text = "Stop"
         Else
             Reader.StopInventory()
+            RefreshButton.Text = App.Singletons.ResourceStrings.ReadString(5559)
         End If
     End Sub
     Private Sub StartPolling(ByVal sender As System.Object)

@@ -93,8 +93,7 @@ Partial Public Class frmSpeedway
 
     Private Sub OnLoadFileClicked(ByVal sender As Object, ByVal e As EventArgs) Handles HelpButton.Click
         Try
-            FileDialog.ShowDialog()
-            LocationTextBox.Text = FileDialog.FileName
+            If FileDialog.ShowDialog() = DialogResult.OK Then LocationTextBox.Text = FileDialog.FileName
         Catch exception1 As Exception
         End Try
     End Sub

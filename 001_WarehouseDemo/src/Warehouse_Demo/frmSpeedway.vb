@@ -75,6 +75,7 @@ Partial Public Class frmSpeedway
                 If Not (_components Is Nothing) Then
                     _components.Dispose()
                 End If
+                _pollTimer.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)
