@@ -166,6 +166,7 @@ Public Class ReaderSetupTests
                                DirectCast(part("openSaveButton"), Button).PerformClick()
                            End Sub
         t.Start()
+        f.FileDialog.InitialDirectory = IO.Path.GetTempPath()   ' Mono opens ~/Desktop, which may not exist
         f.HelpButton.PerformClick()
         t.Dispose()
     End Sub
