@@ -166,22 +166,26 @@ Public Class ReaderSetupTests
                                DirectCast(part("openSaveButton"), Button).PerformClick()
                            End Sub
         t.Start()
-        f.FileDialog.InitialDirectory = IO.Path.GetTempPath()   ' Mono opens ~/Desktop, which may not exist
+        ' A small folder of its own: Mono's dialog starts in ~/Desktop (which may not exist), and
+        ' closing it while it still lists a large folder can hang it.
+        f.FileDialog.InitialDirectory = IO.Path.GetDirectoryName(If(FileName, f.LocationTextBox.Text))
         f.HelpButton.PerformClick()
         t.Dispose()
     End Sub
 
     <Fact>
     Public Sub Browse_SetsDatabasePathFromFileDialog_CancelKeepsIt()
-        Dim db As String = IO.Path.GetTempFileName()
+        Dim dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        Dim db As String = IO.Path.Combine(dir, "chosen.sdf"), kept As String = IO.Path.Combine(dir, "kept.sdf")
+        IO.File.WriteAllText(db, "")
         Using f As frmSpeedway = Open()
-            f.LocationTextBox.Text = "/data/a.sdf"
+            f.LocationTextBox.Text = kept
             AnswerFileDialog(f, db)
             Assert.Equal(db, f.LocationTextBox.Text)
-            f.LocationTextBox.Text = "/data/kept.sdf"
+            f.LocationTextBox.Text = kept
             AnswerFileDialog(f, Nothing)
-            Assert.Equal("/data/kept.sdf", f.LocationTextBox.Text)
+            Assert.Equal(kept, f.LocationTextBox.Text)
         End Using
-        IO.File.Delete(db)
+        IO.Directory.Delete(dir, True)
     End Sub
 End Class
