@@ -8,17 +8,23 @@ Imports Warehouse_Demo
 Public Class ProgramTests
     ''' <summary>Runs Body once a form of type T is shown inside a call that runs its own message loop.</summary>
     Private Shared Sub WhenShown(Of T As Form)(ByVal Body As Action(Of T), ByVal Run As Action)
-        Using timer As New Windows.Forms.Timer() With {.Interval = 100}
-            AddHandler timer.Tick, Sub()
-                                       Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                       If f Is Nothing OrElse Not f.Visible Then Return
-                                       timer.Stop()
-                                       Body(f)
-                                   End Sub
-            timer.Start()
+        Using OnceShown(Body)
             Run()
         End Using
     End Sub
+
+    ''' <summary>A started timer that runs Body once, on the first visible form of type T.</summary>
+    Private Shared Function OnceShown(Of T As Form)(ByVal Body As Action(Of T)) As Windows.Forms.Timer
+        Dim timer As New Windows.Forms.Timer() With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                   If f Is Nothing OrElse Not f.Visible Then Return
+                                   timer.Stop()
+                                   Body(f)
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
 
     <Fact>
     Public Sub Start_ShowsMainWindowWithDatabaseOpenAndAssociationsLoaded()
@@ -36,6 +42,44 @@ Public Class ProgramTests
         Assert.True(AppSettings.SettingsUpgraded)   ' upgraded once, keeping the values set
         Assert.Equal(db, AppSettings.SQLDataSource)
         Assert.False(DBManager.GetInstance().IsOpen)  ' closing the window released the database
+    End Sub
+
+    <Fact>
+    Public Sub ErrorInsideADialog_EndsTheProgramAfterTheErrorDialog()
+        NewDatabase(True)
+        AppSettings.Save()
+        Dim shell As New AppShell()   ' run below as AppShell.Main runs it
+        Dim okClicked As Stopwatch = Nothing, leftRunning As Boolean = False
+        ' A timer a step: each click runs a modal loop inside its own timer's tick.
+        Using menu As Windows.Forms.Timer = OnceShown(Of frmMain)(Sub(f) f.SecondMenuItem.PerformClick()),
+              setPower As Windows.Forms.Timer = OnceShown(Of frmSpeedway)(
+                  Sub(f)
+                      Try
+                          f.SaveButton.PerformClick()   ' before Connect: Reader is Nothing
+                      Catch ex As NullReferenceException
+                          ' As this shell's handler of the loop's ThreadException passes it on (the shells
+                          ' of earlier tests in this process listen there too, so it goes to this one alone).
+                          GetType(AppShell).GetMethod("OnUnhandledException", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(shell, {New UnhandledExceptionEventArgs(True, ex)})
+                      End Try
+                  End Sub),
+              ok As New Windows.Forms.Timer() With {.Interval = 100, .Enabled = True},
+              watchdog As New Windows.Forms.Timer() With {.Interval = 500, .Enabled = True}
+            AddHandler ok.Tick, Sub()
+                                    Dim d As Form = Application.OpenForms.OfType(Of RenleTro.Windows.Forms.BigMessageBoxDialog)().FirstOrDefault(Function(x) x.Visible)
+                                    If d Is Nothing Then Return
+                                    okClicked = If(okClicked, Stopwatch.StartNew())
+                                    CType(d.AcceptButton, Button).PerformClick()
+                                End Sub
+            ' Still running 5 s after OK: a timer's exception unwinds the loop that the program left running.
+            AddHandler watchdog.Tick, Sub()
+                                          If okClicked Is Nothing OrElse okClicked.ElapsedMilliseconds < 5000 OrElse leftRunning Then Return
+                                          leftRunning = True
+                                          Throw New TimeoutException("still running after the error dialog")
+                                      End Sub
+            shell.Run(New String() {})
+        End Using
+        Assert.NotNull(okClicked)
+        Assert.False(leftRunning)
     End Sub
 
     <Fact>

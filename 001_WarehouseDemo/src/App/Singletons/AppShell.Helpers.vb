@@ -7,6 +7,16 @@ Partial Class AppShell
     Friend Function BaseOnInitialize(ByVal commandLineArgs As System.Collections.ObjectModel.ReadOnlyCollection(Of String)) As Boolean
         Return MyBase.OnInitialize(commandLineArgs)
     End Function
+    ''' <summary>
+    ''' Ends the main loop when it is idle after an unhandled exception. Under Mono, the
+    ''' Application.Exit of BaseOnUnhandledException, called from inside a dialog's loop, ends only
+    ''' that loop, and a quit message for the main loop is lost while the context still names the
+    ''' closed main form. ExitThread quits only the loop that runs this shell's context.
+    ''' </summary>
+    Friend Sub EndRun(ByVal sender As Object, ByVal e As EventArgs)
+        ApplicationContext.MainForm = Nothing
+        ApplicationContext.ExitThread()
+    End Sub
     Friend Sub BaseOnRun()
         MyBase.OnRun()
     End Sub
@@ -90,6 +100,7 @@ End Module
 Friend Module RunHandler
     Sub Invoke(ByVal shell As AppShell)
         shell.BaseOnRun()
+        RemoveHandler System.Windows.Forms.Application.Idle, AddressOf shell.EndRun
     End Sub
 End Module
 
@@ -170,7 +181,9 @@ End Module
 
 Friend Module SingletonHolder121
     Function Invoke(ByVal shell As AppShell, ByVal e As Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs) As Boolean
-        Return shell.BaseOnUnhandledException(e)
+        Dim result As Boolean = shell.BaseOnUnhandledException(e)
+        If e.ExitApplication Then AddHandler System.Windows.Forms.Application.Idle, AddressOf shell.EndRun
+        Return result
     End Function
 End Module
 
