@@ -1,7 +1,6 @@
 Imports System.Data.SqlServerCe
 Imports System.IO
 Imports RenleTro.Logger
-Imports RenleTro
 
 Namespace Warehouse_Demo
 Public Class DBManager

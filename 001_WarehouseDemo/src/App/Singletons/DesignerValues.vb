@@ -1,5 +1,3 @@
-Imports System.Drawing
-
 Namespace App.Singletons
 ' The colours, pictures and cursor that the forms' designers take from one-value holders.
 

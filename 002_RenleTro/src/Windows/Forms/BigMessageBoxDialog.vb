@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 Namespace Windows.Forms
     ''' <summary>
     ''' The form behind BigMessageBox.Show: the text in a large font beside the icon, the buttons of
