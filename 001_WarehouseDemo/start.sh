@@ -19,7 +19,7 @@ fi
 # Mono keeps the user settings under the SHA-1 of the program's file URL.
 dir=$data/WarehouseDemo.exe_Url_$(printf 'file://%s' "$exe" | sha1sum | cut -c1-40)
 mkdir -p "$dir"
-[ -f "$dir/user.config" ] || cat > "$dir/user.config" <<'EOF'
+[ -s "$dir/user.config" ] || cat > "$dir/user.config" <<'EOF'
 <?xml version="1.0" encoding="utf-8"?>
 <configuration>
   <configSections>

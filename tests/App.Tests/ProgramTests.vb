@@ -85,15 +85,22 @@ Public Class ProgramTests
     <Fact>
     Public Sub SecondLaunch_GoesToTheFirstInstance()
         Dim exe As String = RepoPath("001_WarehouseDemo", "src", "bin", "Debug", "net48", "WarehouseDemo.exe")
-        Dim first As Process = Process.Start(New ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False})
+        Dim start As New ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False}
+        ' A settings folder of the test's own (Mono's LocalApplicationData follows XDG_DATA_HOME), so
+        ' killing the first instance never leaves the user's settings file half written.
+        Dim settings As String = Path.Combine(Path.GetTempPath(), "warehouse-" & Guid.NewGuid().ToString("N"))
+        start.EnvironmentVariables("XDG_DATA_HOME") = settings
+        Dim first As Process = Process.Start(start)
         Try
             ' The first instance is ready once it listens on its single-instance pipe.
             Assert.True(WaitUntil(Function() ListensOnPipe(first.Id), 20000))
-            Dim second As Process = Process.Start(New ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False})
+            Dim second As Process = Process.Start(start)
             Assert.True(second.WaitForExit(20000))
             Assert.False(first.HasExited)
         Finally
             If Not first.HasExited Then first.Kill()
+            first.WaitForExit()
+            If Directory.Exists(settings) Then Directory.Delete(settings, True)
         End Try
     End Sub
 
