@@ -27,7 +27,7 @@ Namespace Logger
         ''' Logs an exception raised in Source, with its message and stack trace on the same line.
         ''' </summary>
         Public Sub NLog(ByVal Level As LogLevel, ByVal Source As String, ByVal Ex As Exception)
-            WriteToLog(Level, "{0}: {1}", Source, Ex.ToString().Replace(Environment.NewLine, " | "))
+            WriteToLog(Level, "{0}: {1}", Source, Ex.ToString())
         End Sub
 
         ''' <summary>
@@ -41,7 +41,8 @@ Namespace Logger
             Catch ex As FormatException
                 Text = Format & " " & String.Join(", ", Args)
             End Try
-            Dim Line As String = String.Format("{0:yyyy-MM-dd HH:mm:ss.fff} [{1}] {2}", DateTime.Now, Level, Text)
+            ' One line per call: the line breaks of the text (an exception's message, say) become " | ".
+            Dim Line As String = String.Format("{0:yyyy-MM-dd HH:mm:ss.fff} [{1}] {2}", DateTime.Now, Level, Text).Replace(Environment.NewLine, " | ")
             Try
                 SyncLock mLock
                     Directory.CreateDirectory(Path.GetDirectoryName(LogFile))
