@@ -37,8 +37,13 @@ Module Program
 
         Dim source As New OdbcConnection(args(0))
         Dim copy As New SqliteConnection("Data Source=" & target & ";")
-        CreateLike(source, copy, table)
-        Dim ok As Boolean = CopyTable(source, copy, table)
+        Dim ok As Boolean
+        Try
+            CreateLike(source, copy, table)
+            ok = CopyTable(source, copy, table)
+        Catch ex As Common.DbException   ' no such table, say: logged and reported as a failed copy
+            RenleTro.Logger.NLog(RenleTro.Logger.LogLevel.Error, "CopyTableExample", ex)
+        End Try
         Dim message As String = If(ok, String.Format("Copied {0} into {1}: {2} rows", table, target, CountRows(copy, table)),
                                        "The copy failed; see " & RenleTro.Logger.LogFile)
         Console.WriteLine(message)
