@@ -50,8 +50,9 @@ Partial Public Class frmSpeedway
     Friend WithEvents mRdrCtrl As Warehouse_Demo.LLRPControl
 
     ''' <summary>
-    ''' Field initializers run before the constructor body, so this timer starts before
-    ''' InitializeComponent creates the controls. StartPolling runs on a thread-pool thread, and any
+    ''' Field initializers run before the constructor body, so this timer is made before
+    ''' InitializeComponent creates the controls; its due time and period are infinite, so it first
+    ''' runs when HandleTagsRead calls Change. StartPolling runs on a thread-pool thread, and any
     ''' control it touches must be reached through Invoke. The second argument is the state passed
     ''' to the callback; the last two are the due time and period in milliseconds.
     ''' </summary>
