@@ -177,6 +177,38 @@ Public Class ProgramTests
         Assert.Equal(Tuple.Create(-1, -1), wm.RetrieveCurrentLocation(New TagAssociation() With {.TagUID = "unknown"}))
     End Sub
 
+    ''' <summary>The program's WarehouseManager with a wakeup interval short enough for a test.</summary>
+    Private Class QuickWarehouse
+        Inherits WarehouseManager
+        Public Sub New(ByVal WakeupMS As Integer)
+            mWakeupInterval = WakeupMS
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub Warehouse_TagNotSeenForAWakeupInterval_LeavesItsSlot()
+        Dim wm As New QuickWarehouse(300)
+        Dim moves As New Concurrent.ConcurrentQueue(Of String)
+        AddHandler wm.TagMoved, Sub(t, before, after) moves.Enqueue(String.Format("{0}:{1}->{2}", t.TagUID, before, after))
+        Dim gone As New TagAssociation() With {.TagUID = "GONE"}, kept As New TagAssociation() With {.TagUID = "KEPT"}
+        wm.Start()
+        Thread.Sleep(300)   ' its thread first resets the tables, as it does before the reader's first tags
+        Try
+            wm.UpdateTag(gone, 1)
+            Assert.True(WaitUntil(Function()
+                                      wm.UpdateTag(kept, 1)   ' read on every pass, as the reader reports it
+                                      Return moves.Contains("GONE:(1, 1)->(-1, -1)")
+                                  End Function))
+            Assert.Equal(Tuple.Create(-1, -1), wm.RetrieveCurrentLocation(gone))
+            Assert.Equal(Tuple.Create(1, 2), wm.RetrieveCurrentLocation(kept))
+            Assert.DoesNotContain("KEPT:(1, 2)->(-1, -1)", moves)
+            wm.UpdateTag(gone, 1)   ' read again: placed anew, in the slot it freed
+            Assert.Equal("GONE:(-1, -1)->(1, 1)", moves.Last())
+        Finally
+            wm.Shutdown(1000)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Reader_Connects_SendsPowers_ReportsTagsWithAntenna()
         Using reader As New ReaderStandIn(BLUE_TAG & " 1", ORANGE_TAG & " 3")

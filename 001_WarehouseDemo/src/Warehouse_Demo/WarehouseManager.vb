@@ -59,6 +59,12 @@ Public Class WarehouseManager
 
     Private AreaMatrix As SortedList(Of Integer, Boolean())
 
+    ' The tags behind WarehouseAreaList, by TagUID, so that RemoveExpiredTags can report them.
+    Private KnownTags As SortedList(Of String, TagAssociation)
+
+    ' Held by UpdateTag (UI thread) and RemoveExpiredTags (manager thread) while they use the tables.
+    Private ReadOnly TableLock As New Object()
+
     Public Sub New()
         ' Initialize the tag area matrix.
         ResetAreaTables()
@@ -105,33 +111,37 @@ Public Class WarehouseManager
     ''' another antenna frees its old slot. Antenna must be a key in AreaMatrix (0 to 7).
     ''' </summary>
     Public Sub UpdateTag(ByVal RFTag As TagAssociation, ByVal Antenna As Integer)
-        Dim OldLocation As Tuple(Of Integer, Integer) = Tuple.Create(-1, -1)
-        Dim NewLocation As Tuple(Of Integer, Integer) = Tuple.Create(-1, -1)
-        Dim Row As Integer = FindNextRow(Antenna)
+        SyncLock TableLock
+            Dim OldLocation As Tuple(Of Integer, Integer) = Tuple.Create(-1, -1)
+            Dim NewLocation As Tuple(Of Integer, Integer) = Tuple.Create(-1, -1)
+            Dim Row As Integer = FindNextRow(Antenna)
 
-        NewLocation = Tuple.Create(Antenna, Row)
-        SetAreaItem(Antenna, Row, True)
+            NewLocation = Tuple.Create(Antenna, Row)
+            SetAreaItem(Antenna, Row, True)
 
-        ' Check to see if this tag is already known.
-        If (WarehouseAreaList.ContainsKey(RFTag.TagUID)) Then
-            OldLocation = WarehouseAreaList(RFTag.TagUID)
+            ' Check to see if this tag is already known.
+            If (WarehouseAreaList.ContainsKey(RFTag.TagUID)) Then
+                OldLocation = WarehouseAreaList(RFTag.TagUID)
 
-            ' Check to see if the tag is still seen by the same antenna.
-            If (OldLocation.Item1 = Antenna) Then
-                NewLocation = OldLocation
-                SetAreaItem(Antenna, Row, False)
+                ' Check to see if the tag is still seen by the same antenna.
+                If (OldLocation.Item1 = Antenna) Then
+                    NewLocation = OldLocation
+                    SetAreaItem(Antenna, Row, False)
+                Else
+                    SetAreaItem(OldLocation.Item1, OldLocation.Item2, False)
+                End If
+
+                ' Update our stored location.
+                WarehouseAreaList(RFTag.TagUID) = NewLocation
             Else
-                SetAreaItem(OldLocation.Item1, OldLocation.Item2, False)
+                WarehouseAreaList.Add(RFTag.TagUID, NewLocation)
             End If
+            RFTag.LastSeen = DateTime.Now
+            KnownTags(RFTag.TagUID) = RFTag
 
-            ' Update our stored location.
-            WarehouseAreaList(RFTag.TagUID) = NewLocation
-        Else
-            WarehouseAreaList.Add(RFTag.TagUID, NewLocation)
-        End If
-
-        ' For a tag seen for the first time, PreviousArea is (-1, -1).
-        RaiseEvent TagMoved(RFTag, OldLocation, NewLocation)
+            ' For a tag seen for the first time, PreviousArea is (-1, -1).
+            RaiseEvent TagMoved(RFTag, OldLocation, NewLocation)
+        End SyncLock
     End Sub
 
     Public Overrides ReadOnly Property Name As String
@@ -167,7 +177,7 @@ Public Class WarehouseManager
 
                     Select Case WaitResult
                         Case System.Threading.WaitHandle.WaitTimeout
-
+                            mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.CheckForExpiredTags))
                         Case 0
 
                         Case 1
@@ -197,8 +207,23 @@ Public Class WarehouseManager
         mCurrentState = NewState
     End Sub
 
+    ''' <summary>
+    ''' Takes each tag not seen for a wakeup interval out of the tables and reports it moved to
+    ''' (-1, -1); read again, it is placed as a tag seen for the first time.
+    ''' </summary>
     Private Sub RemoveExpiredTags()
+        SyncLock TableLock
+            For Each RFTag As TagAssociation In KnownTags.Values.ToList()
+                If ((DateTime.Now - RFTag.LastSeen).TotalMilliseconds > mWakeupInterval) Then
+                    Dim OldLocation As Tuple(Of Integer, Integer) = WarehouseAreaList(RFTag.TagUID)
 
+                    SetAreaItem(OldLocation.Item1, OldLocation.Item2, False)
+                    WarehouseAreaList.Remove(RFTag.TagUID)
+                    KnownTags.Remove(RFTag.TagUID)
+                    RaiseEvent TagMoved(RFTag, OldLocation, Tuple.Create(-1, -1))
+                End If
+            Next
+        End SyncLock
     End Sub
 
     ''' <summary>
@@ -208,6 +233,7 @@ Public Class WarehouseManager
     Private Sub ResetAreaTables()
         ' Purge the known location table.
         WarehouseAreaList = New SortedList(Of String, Tuple(Of Integer, Integer))()
+        KnownTags = New SortedList(Of String, TagAssociation)()
 
         ' Initialize the tag area matrix.
         AreaMatrix = New SortedList(Of Integer, Boolean())()
