@@ -174,6 +174,12 @@ Public Class ProgramTests
         wm.UpdateTag(a, 2)      ' moved: frees row 1 of antenna 1
         wm.UpdateTag(c, 1)      ' which the next tag takes
         Assert.Equal({"A:(-1, -1)->(1, 1)", "B:(-1, -1)->(1, 2)", "A:(1, 1)->(1, 1)", "A:(1, 1)->(2, 1)", "C:(-1, -1)->(1, 1)"}, moves)
+        For n As Integer = 1 To 20  ' antenna 3 full
+            wm.UpdateTag(New TagAssociation() With {.TagUID = "F" & n}, 3)
+        Next
+        wm.UpdateTag(New TagAssociation() With {.TagUID = "F5"}, 3)      ' seen again: keeps its row
+        wm.UpdateTag(New TagAssociation() With {.TagUID = "EXTRA"}, 3)   ' no free row: placed without a slot
+        Assert.Equal({"F5:(3, 5)->(3, 5)", "EXTRA:(-1, -1)->(3, -1)"}, moves.Skip(25))
         Assert.Equal(Tuple.Create(-1, -1), wm.RetrieveCurrentLocation(New TagAssociation() With {.TagUID = "unknown"}))
     End Sub
 

@@ -63,7 +63,7 @@ Public Class DBManager
         Try
             Dim sql As String = String.Format(SQLQueries.TagAssociation.SelectByUID, MakeQuoteSafe(TagAss.TagUID))
 
-            SyncLock lock_instance
+            SyncLock mSqlConnection
                 Dim mySqlCommand = mSqlConnection.CreateCommand()
                 mySqlCommand.CommandText = sql
                 Dim mySqlDataReader = mySqlCommand.ExecuteReader()
@@ -80,9 +80,11 @@ Public Class DBManager
                     Logger.Log(LogLevel.Error, "Error reading tag associations: " & ex.Message)
                 Finally
                     mySqlDataReader.Close()
+                    mySqlCommand.Dispose()
                 End Try
             End SyncLock
         Catch ex As Exception
+            Logger.Log(LogLevel.Error, "Error reading tag association: " & ex.Message)
         End Try
 
         Return False
@@ -93,7 +95,7 @@ Public Class DBManager
         Dim ret = New List(Of TagAssociation)()
 
         Try
-            SyncLock lock_instance
+            SyncLock mSqlConnection
                 Dim mySqlCommand = mSqlConnection.CreateCommand()
                 mySqlCommand.CommandText = SQLQueries.TagAssociation.SelectAll
                 Dim mySqlDataReader = mySqlCommand.ExecuteReader()
@@ -112,6 +114,7 @@ Public Class DBManager
                     Logger.Log(LogLevel.Error, "Error reading tag associations: " & ex.Message)
                 Finally
                     mySqlDataReader.Close()
+                    mySqlCommand.Dispose()
                 End Try
             End SyncLock
         Catch ex As Exception
@@ -126,7 +129,7 @@ Public Class DBManager
         Dim sl = New SortedList(Of String, TagAssociation)()
 
         Try
-            SyncLock lock_instance
+            SyncLock mSqlConnection
                 Dim mySqlCommand = mSqlConnection.CreateCommand()
                 mySqlCommand.CommandText = SQLQueries.TagAssociation.SelectAll
                 Dim mySqlDataReader = mySqlCommand.ExecuteReader()
@@ -145,6 +148,7 @@ Public Class DBManager
                     Logger.Log(LogLevel.Error, "Error reading tag associations: " & ex.Message)
                 Finally
                     mySqlDataReader.Close()
+                    mySqlCommand.Dispose()
                 End Try
             End SyncLock
         Catch ex As Exception
@@ -191,9 +195,8 @@ Public Class DBManager
             If cur(SQLQueries.TagAssociation.FIELD_IMAGE) IsNot DBNull.Value Then
                 Dim data As Byte() = DirectCast(cur(SQLQueries.TagAssociation.FIELD_IMAGE), Byte())
 
-                Using ms As New MemoryStream(data)
-                    ret.TagImage = Image.FromStream(ms)
-                End Using
+                ' The image reads from its stream for as long as it lives, so the stream stays open.
+                ret.TagImage = Image.FromStream(New MemoryStream(data))
             Else
                 ret.TagImage = Nothing
             End If
@@ -201,9 +204,7 @@ Public Class DBManager
             If cur(SQLQueries.TagAssociation.FIELD_IMAGE_SELECTED) IsNot DBNull.Value Then
                 Dim data As Byte() = DirectCast(cur(SQLQueries.TagAssociation.FIELD_IMAGE_SELECTED), Byte())
 
-                Using ms2 As New MemoryStream(data)
-                    ret.TagImageSelected = Image.FromStream(ms2)
-                End Using
+                ret.TagImageSelected = Image.FromStream(New MemoryStream(data))
             Else
                 ret.TagImageSelected = Nothing
             End If

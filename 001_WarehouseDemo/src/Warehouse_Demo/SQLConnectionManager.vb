@@ -114,8 +114,9 @@ Public Class SQLConnectionManager
           Logger.Log(Logger.LogLevel.Error, "Error fetching Data from DB: ({1}) from {0}", System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message)
           ASSERT.Error
         Finally
-          ' The reader is disposed even when reading fails.
+          ' The reader and its command are disposed even when reading fails.
           tempReader.Dispose()
+          tempCommand.Dispose()
         End Try
       Catch ex As SqlCeException
         Logger.Log(Logger.LogLevel.Error, "Error fetching Data from DB: ({1}) from {0}", System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message)
@@ -166,13 +167,13 @@ Public Class SQLConnectionManager
       Dim ConnectTimeoutString As String = "; Connect Timeout = " & ConnectionTimeout.ToString()
 
       ' With a timeout of 60, "Data Source=a.sdf; Connect Timeout =30;" becomes "Data
-      ' Source=a.sdf; Connect Timeout = 60".
+      ' Source=a.sdf; Connect Timeout = 60;".
       If Regex.Match(SQLConnectString, "; *Connect *Timeout *=[0-9]*;", RegexOptions.IgnoreCase).Success Then
-        Return Regex.Replace(SQLConnectString, "; *Connect *Timeout *=[0-9]*;", ConnectTimeoutString)
+        Return Regex.Replace(SQLConnectString, "; *Connect *Timeout *=[0-9]*;", ConnectTimeoutString & ";", RegexOptions.IgnoreCase)
       Else
-        ' With a timeout of 60, "Data Source=a.sdf" becomes "Data Source=a.sdf;; Connect Timeout =
-        ' 60".
-        Return Regex.Replace(SQLConnectString, "; Connect Timeout = ", "") & ";" & ConnectTimeoutString
+        ' With a timeout of 60, "Data Source=a.sdf" and this function's own "Data Source=a.sdf;
+        ' Connect Timeout = 30" both become "Data Source=a.sdf;; Connect Timeout = 60".
+        Return Regex.Replace(SQLConnectString, "; Connect Timeout = [0-9]*", "", RegexOptions.IgnoreCase) & ";" & ConnectTimeoutString
       End If
 
     Catch ex As Exception

@@ -97,8 +97,11 @@ Public Class WarehouseManager
         Return -1
     End Function
 
+    ''' <summary>
+    ''' Row -1, which FindNextRow gives for a full antenna, holds no slot and changes nothing.
+    ''' </summary>
     Private Sub SetAreaItem(ByVal Antenna As Integer, ByVal Row As Integer, ByVal Value As Boolean)
-        AreaMatrix(Antenna)(Row - 1) = Value
+        If Row > 0 Then AreaMatrix(Antenna)(Row - 1) = Value
     End Sub
 
     Public Sub Clear()
@@ -108,7 +111,8 @@ Public Class WarehouseManager
     ''' <summary>
     ''' Claims a slot before checking whether the tag is known, then hands it back if the antenna is
     ''' unchanged, so a tag re-read by the same antenna keeps its original row. A tag moving to
-    ''' another antenna frees its old slot. Antenna must be a key in AreaMatrix (0 to 7).
+    ''' another antenna frees its old slot. Antenna must be a key in AreaMatrix (0 to 7). A new tag
+    ''' on an antenna whose 20 rows are taken is placed at row -1.
     ''' </summary>
     Public Sub UpdateTag(ByVal RFTag As TagAssociation, ByVal Antenna As Integer)
         SyncLock TableLock

@@ -254,10 +254,11 @@ Public Class frmAssociations
         ' DefaultButton2 makes No the default, so pressing Enter does not clear everything.
         If MsgBox("Be careful, you are about to delete the association for ALL containers - continue ?", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "Clear All Tagassociations") = MsgBoxResult.Yes Then
             Try
-                ' Rows are deleted one at a time. If an exception is thrown, earlier rows stay
+                ' Rows are deleted one at a time. If a delete throws or fails, earlier rows stay
                 ' deleted and the list view is not cleared.
                 For Each ta In mDBMgr.GetTagAssociations()
                     Dim Res As Boolean = mDBMgr.DeleteTagAssociation(ta.TagUID)
+                    If Not Res Then Throw New Exception("the association of " & ta.TagUID & " was not deleted")
                 Next
                 TagListView.Items.Clear()
             Catch ex As Exception
