@@ -43,6 +43,14 @@ Public Class CopyTableTests
         Assert.Equal(ConnectionState.Closed, src.State)
         Assert.Equal(ConnectionState.Closed, dst.State)
         Assert.Equal({"1|a|2020-05-01", "2|b|NULL", "3|c|1971-01-01", "4|d|NULL"}, Rows(dst))
+        Dim Codes As String = "CREATE TABLE codes (code TEXT PRIMARY KEY, name TEXT)"   ' a text key
+        Dim dst2 As SqliteConnection = NewDb(Codes)
+        Assert.True(CopyTable(NewDb(Codes, "INSERT INTO codes VALUES ('x1','a')"), dst2, "codes"))
+        dst2.Open()
+        Using cmd As New SqliteCommand("SELECT code || '|' || name FROM codes", dst2)
+            Assert.Equal("x1|a", cmd.ExecuteScalar())
+        End Using
+        dst2.Close()
     End Sub
 
     <Fact>

@@ -59,9 +59,9 @@ Public Class OdbcConnectionManagerTests
             Assert.Null(db.ExecuteSingleItemQuery($"SELECT id FROM {t} WHERE id=99"))
             Assert.Equal(3, db.ExecuteCountQuery($"SELECT COUNT(*) FROM {t}"))
             Assert.Equal(0, db.ExecuteCountQuery($"SELECT id FROM {t} WHERE id=99"))
-            ' a failing statement is logged, not thrown
+            ' a failing statement is logged, not thrown, and gives -1, not 0 rows
             Dim start As Long = Mark()
-            Assert.Equal(0, db.ExecuteNonQuery($"INSERT INTO {t} VALUES (1,'dup')"))
+            Assert.Equal(-1, db.ExecuteNonQuery($"INSERT INTO {t} VALUES (1,'dup')"))
             Assert.Null(db.ExecuteSingleItemQuery("SELECT nosuchcolumn FROM " & t))
             Dim logged As String() = LinesSince(start)
             Assert.Contains(logged, Function(l) l.Contains("Duplicate entry"))

@@ -55,9 +55,8 @@ Public Module Misc
                     param.DbType = DbType.DateTime
                 End If
 
-                ' This runs after the date check, so a key column ends up Int32 even if it is a
-                ' date and then skips the 1971 blanking.
-                If CStr(r("IsKey")) = "True" Then
+                ' Only an integer key is bound as Int32; a text or date key keeps its own type.
+                If CStr(r("IsKey")) = "True" AndAlso r("DataType") Is GetType(Integer) Then
                     param.DbType = DbType.Int32
                 End If
                 Dim discard As Integer = DestinationCmd.Parameters.Add(param)

@@ -57,8 +57,10 @@ Public MustInherit Class ODBCConnectionManager
                         Continue Do
                     End If
                     LogException(e, CmdText)
+                    RowsAffected = -1
                 Catch e As Exception
                     LogException(e, CmdText)
+                    RowsAffected = -1
                 End Try
                 ShouldRetry = False
             Loop
@@ -82,8 +84,10 @@ Public MustInherit Class ODBCConnectionManager
                         Continue Do
                     End If
                     LogException(e, CmdText)
+                    RowsAffected = -1
                 Catch e As Exception
                     LogException(e, CmdText)
+                    RowsAffected = -1
                 End Try
                 ShouldRetry = False
             Loop
@@ -209,7 +213,7 @@ Public MustInherit Class ODBCConnectionManager
             Logger.WriteToLog(Logger.LogLevel.ERROR, "Odbc Exception was raised attempting to query for {0} Odbc Exception was {1}", System.Reflection.MethodBase.GetCurrentMethod().Name, OdbcEx.Errors.Count)
             Dim count As Integer = 0
             For Each err As OdbcError In OdbcEx.Errors
-                Logger.WriteToLog(Logger.LogLevel.ERROR, "Error {0}: {1} at state {2}", System.Reflection.MethodBase.GetCurrentMethod().Name, count, err.Message, err.NativeError, err.SQLState)
+                Logger.WriteToLog(Logger.LogLevel.ERROR, "Error {1}: {2} at state {4}", System.Reflection.MethodBase.GetCurrentMethod().Name, count, err.Message, err.NativeError, err.SQLState)
                 count += 1
             Next
             If CmdText IsNot Nothing Then
