@@ -17,18 +17,18 @@ Namespace App.Singletons
 
         <Global.System.STAThreadAttribute()> _
         Public Shared Sub Main(ByVal args As String())
-            AppInitializer.Initialize()
+            System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
             Dim shell As AppShell = New AppShell()
-            SingletonHolder0042.Apply(shell, args)
+            shell.Run(args)
         End Sub
 
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = MainFormProvider.Invoke()
+            Me.MainForm = New Global.Warehouse_Demo.frmMain()
         End Sub
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
         Protected Overrides Sub OnCreateSplashScreen()
-            SplashScreenSetter.Apply(Me, ResourceBlob.ReadInt32(24))
+            Me.MinimumSplashScreenDisplayTime = ResourceBlob.ReadInt32(24)
         End Sub
     End Class
 End Namespace

@@ -6,40 +6,30 @@ Partial Class AppShell
     ''' and main form are created, so this result decides whether the application runs.
     ''' </summary>
     Protected Overrides Function OnInitialize(ByVal commandLineArgs As System.Collections.ObjectModel.ReadOnlyCollection(Of String)) As Boolean
-        SingletonHolder50.Apply(SingletonHolder36.Invoke(), ResourceStrings.ReadString(182))
-        Dim currentProcess As System.Diagnostics.Process = SingletonHolder022.Invoke()
-        Dim result As Boolean
-        ' The affinity value starts as IntPtr.Zero and reaches the process only through the two
-        ' calls below.
-        Dim affinity As IntPtr = Nothing
-        SingletonHolder9.Invoke(affinity, ResourceBlob.ReadInt32(28))
-        Pipeline.Apply(currentProcess, affinity)
-        result = ArgumentsHandler.Invoke(Me, commandLineArgs)
-        Return result
+        System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo(ResourceStrings.ReadString(182))
+        System.Diagnostics.Process.GetCurrentProcess().ProcessorAffinity = New IntPtr(ResourceBlob.ReadInt32(28))
+        Return MyBase.OnInitialize(commandLineArgs)
     End Function
 
-    ''' <summary>
-    ''' The base OnRun is not called, so the delegated call must start the run loop.
-    ''' </summary>
     Protected Overrides Sub OnRun()
-        RunHandler.Invoke(Me)
+        MyBase.OnRun()
+        RemoveHandler System.Windows.Forms.Application.Idle, AddressOf EndRun
     End Sub
 
     Protected Overrides Sub OnShutdown()
-        SingletonHolder041.Invoke(Me)
+        MyBase.OnShutdown()
     End Sub
 
     ''' <summary>
     ''' A False result cancels start-up and the main form is never shown.
     ''' </summary>
     Protected Overrides Function OnStartup(ByVal eventArgs As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) As Boolean
-        If Not SingleInstanceChecker.Apply(SingletonHolder0942.Invoke()) Then
-            SingletonHolder083.Apply(SingletonHolder0942.Invoke())
-            SingletonHolder098.Apply(SingletonHolder0942.Invoke(), ResourceBlob.ReadInt32(32) <> 0)
-            SingletonHolder42.Apply(SingletonHolder0942.Invoke())
+        If Not My.Settings.SettingsUpgraded Then
+            My.Settings.Upgrade()
+            My.Settings.SettingsUpgraded = ResourceBlob.ReadInt32(32) <> 0
+            My.Settings.Save()
         End If
-        Dim result As Boolean = SingletonHolder1483.Invoke(Me, eventArgs)
-        Return result
+        Return MyBase.OnStartup(eventArgs)
     End Function
 
     ''' <summary>
@@ -47,13 +37,14 @@ Partial Class AppShell
     ''' launched again.
     ''' </summary>
     Protected Overrides Sub OnStartupNextInstance(ByVal eventArgs As Microsoft.VisualBasic.ApplicationServices.StartupNextInstanceEventArgs)
-        NextInstanceHandler.Invoke(Me, eventArgs)
+        MyBase.OnStartupNextInstance(eventArgs)
     End Sub
 
     Protected Overrides Function OnUnhandledException(ByVal e As Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs) As Boolean
         ' The dialog is shown before the handled/unhandled result is computed.
-        Dim answer As System.Windows.Forms.DialogResult = ErrorDialog.Invoke(Dispatcher.Invoke(ResourceStrings.ReadString(199), SingletonHolder1332.Apply(ExceptionMessageProvider.Apply(e))), ResourceStrings.ReadString(278), CType(ResourceBlob.ReadInt32(36), System.Windows.Forms.MessageBoxButtons), CType(ResourceBlob.ReadInt32(40), System.Windows.Forms.MessageBoxIcon))
-        Dim result As Boolean = SingletonHolder121.Invoke(Me, e)
+        Global.RenleTro.Windows.Forms.BigMessageBox.Show(String.Concat(ResourceStrings.ReadString(199), e.Exception.Message), ResourceStrings.ReadString(278), CType(ResourceBlob.ReadInt32(36), System.Windows.Forms.MessageBoxButtons), CType(ResourceBlob.ReadInt32(40), System.Windows.Forms.MessageBoxIcon))
+        Dim result As Boolean = MyBase.OnUnhandledException(e)
+        If e.ExitApplication Then AddHandler System.Windows.Forms.Application.Idle, AddressOf EndRun
         Return result
     End Function
 
@@ -71,6 +62,17 @@ Partial Class AppShell
 
     Private Sub AppShell_NetworkAvailabilityChanged(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.Devices.NetworkAvailableEventArgs) Handles Me.NetworkAvailabilityChanged
 
+    End Sub
+
+    ''' <summary>
+    ''' Ends the main loop when it is idle after an unhandled exception. Under Mono, the
+    ''' Application.Exit of the base OnUnhandledException, called from inside a dialog's loop, ends
+    ''' only that loop, and a quit message for the main loop is lost while the context still names
+    ''' the closed main form. ExitThread quits only the loop that runs this shell's context.
+    ''' </summary>
+    Private Sub EndRun(ByVal sender As Object, ByVal e As EventArgs)
+        ApplicationContext.MainForm = Nothing
+        ApplicationContext.ExitThread()
     End Sub
 
     Private Sub AppShell_Shutdown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shutdown
