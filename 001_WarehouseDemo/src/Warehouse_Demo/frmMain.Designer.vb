@@ -160,7 +160,7 @@ Partial Class frmMain
         '
         Me.TitleLabel.Anchor = CType(ResourceBlob.ReadInt32(1120), System.Windows.Forms.AnchorStyles)
         Me.TitleLabel.AutoSize = ResourceBlob.ReadInt32(1124) <> 0
-        Me.TitleLabel.ForeColor = SingletonHolder1232.GetValue()
+        Me.TitleLabel.ForeColor = System.Drawing.Color.Navy
         Me.TitleLabel.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(1128), ResourceBlob.ReadInt32(1132))
         Me.TitleLabel.Name = ResourceStrings.ReadString(4167)
         Me.TitleLabel.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(1136), ResourceBlob.ReadInt32(1140))
@@ -172,7 +172,7 @@ Partial Class frmMain
         Me.FooterLabel.Anchor = CType(ResourceBlob.ReadInt32(1148), System.Windows.Forms.AnchorStyles)
         Me.FooterLabel.AutoSize = ResourceBlob.ReadInt32(1152) <> 0
         Me.FooterLabel.Font = New System.Drawing.Font(ResourceStrings.ReadString(1915), ResourceBlob.ReadSingle(1156), CType(ResourceBlob.ReadInt32(1160), System.Drawing.FontStyle), CType(ResourceBlob.ReadInt32(1164), System.Drawing.GraphicsUnit), CByte(ResourceBlob.ReadInt32(1168)))
-        Me.FooterLabel.ForeColor = FooterColorHolder.GetValue()
+        Me.FooterLabel.ForeColor = System.Drawing.Color.Red
         Me.FooterLabel.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(1172), ResourceBlob.ReadInt32(1176))
         Me.FooterLabel.Name = ResourceStrings.ReadString(4207)
         Me.FooterLabel.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(1180), ResourceBlob.ReadInt32(1184))
@@ -188,7 +188,7 @@ Partial Class frmMain
         '
         Me.CountLabel.AutoSize = ResourceBlob.ReadInt32(1200) <> 0
         Me.CountLabel.Font = New System.Drawing.Font(ResourceStrings.ReadString(1915), ResourceBlob.ReadSingle(1204), CType(ResourceBlob.ReadInt32(1208), System.Drawing.FontStyle), CType(ResourceBlob.ReadInt32(1212), System.Drawing.GraphicsUnit), CByte(ResourceBlob.ReadInt32(1216)))
-        Me.CountLabel.ForeColor = SingletonHolder082.GetValue()
+        Me.CountLabel.ForeColor = System.Drawing.Color.DarkBlue
         Me.CountLabel.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(1220), ResourceBlob.ReadInt32(1224))
         Me.CountLabel.Name = ResourceStrings.ReadString(4287)
         Me.CountLabel.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(1228), ResourceBlob.ReadInt32(1232))
@@ -199,7 +199,7 @@ Partial Class frmMain
         '
         Me.DetailLabel.AutoSize = ResourceBlob.ReadInt32(1240) <> 0
         Me.DetailLabel.Font = New System.Drawing.Font(ResourceStrings.ReadString(1915), ResourceBlob.ReadSingle(1244), CType(ResourceBlob.ReadInt32(1248), System.Drawing.FontStyle), CType(ResourceBlob.ReadInt32(1252), System.Drawing.GraphicsUnit), CByte(ResourceBlob.ReadInt32(1256)))
-        Me.DetailLabel.ForeColor = SingletonHolder032.GetValue()
+        Me.DetailLabel.ForeColor = System.Drawing.Color.DimGray
         Me.DetailLabel.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(1260), ResourceBlob.ReadInt32(1264))
         Me.DetailLabel.Name = ResourceStrings.ReadString(4321)
         Me.DetailLabel.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(1268), ResourceBlob.ReadInt32(1272))
@@ -307,13 +307,13 @@ Partial Class frmMain
         '
         'ThirdPhotoEdit
         '
-        Me.ThirdPhotoEdit.BackgroundImage = SingletonHolder051.GetValue()
+        Me.ThirdPhotoEdit.BackgroundImage = ImageResources.OutboundOrder
         Me.ThirdPhotoEdit.BackgroundImageLayout = CType(ResourceBlob.ReadInt32(1712), System.Windows.Forms.ImageLayout)
         Me.ThirdPhotoEdit.Dock = CType(ResourceBlob.ReadInt32(1716), System.Windows.Forms.DockStyle)
-        Me.ThirdPhotoEdit.EditValue = SingletonHolder68.GetValue()
+        Me.ThirdPhotoEdit.EditValue = ImageResources.OutboundOrderFLAG
         Me.ThirdPhotoEdit.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(1720), ResourceBlob.ReadInt32(1724))
         Me.ThirdPhotoEdit.Name = ResourceStrings.ReadString(4511)
-        Me.ThirdPhotoEdit.Properties.Appearance.BackColor = SingletonHolder53.GetValue()
+        Me.ThirdPhotoEdit.Properties.Appearance.BackColor = System.Drawing.Color.White
         Me.ThirdPhotoEdit.Properties.Appearance.Options.UseBackColor = ResourceBlob.ReadInt32(1728) <> 0
         Me.ThirdPhotoEdit.Properties.BorderStyle = CType(ResourceBlob.ReadInt32(1732), DevExpress.XtraEditors.Controls.BorderStyles)
         Me.ThirdPhotoEdit.Properties.PictureAlignment = CType(ResourceBlob.ReadInt32(1736), System.Drawing.ContentAlignment)
@@ -403,13 +403,13 @@ Partial Class frmMain
         '
         'FourthPhotoEdit
         '
-        Me.FourthPhotoEdit.BackgroundImage = SingletonHolder0982.GetValue()
+        Me.FourthPhotoEdit.BackgroundImage = ImageResources.QualityControlRework
         Me.FourthPhotoEdit.BackgroundImageLayout = CType(ResourceBlob.ReadInt32(2088), System.Windows.Forms.ImageLayout)
         Me.FourthPhotoEdit.Dock = CType(ResourceBlob.ReadInt32(2092), System.Windows.Forms.DockStyle)
-        Me.FourthPhotoEdit.EditValue = InstanceHolder13.GetValue()
+        Me.FourthPhotoEdit.EditValue = ImageResources.QualityControlReworkFLAG
         Me.FourthPhotoEdit.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(2096), ResourceBlob.ReadInt32(2100))
         Me.FourthPhotoEdit.Name = ResourceStrings.ReadString(4696)
-        Me.FourthPhotoEdit.Properties.Appearance.BackColor = SingletonHolder53.GetValue()
+        Me.FourthPhotoEdit.Properties.Appearance.BackColor = System.Drawing.Color.White
         Me.FourthPhotoEdit.Properties.Appearance.Options.UseBackColor = ResourceBlob.ReadInt32(2104) <> 0
         Me.FourthPhotoEdit.Properties.BorderStyle = CType(ResourceBlob.ReadInt32(2108), DevExpress.XtraEditors.Controls.BorderStyles)
         Me.FourthPhotoEdit.Properties.PictureAlignment = CType(ResourceBlob.ReadInt32(2112), System.Drawing.ContentAlignment)
@@ -437,14 +437,14 @@ Partial Class frmMain
         '
         'FirstPhotoEdit
         '
-        Me.FirstPhotoEdit.BackgroundImage = SingletonHolder1063.GetValue()
+        Me.FirstPhotoEdit.BackgroundImage = ImageResources.Inventory
         Me.FirstPhotoEdit.BackgroundImageLayout = CType(ResourceBlob.ReadInt32(2220), System.Windows.Forms.ImageLayout)
-        Me.FirstPhotoEdit.Cursor = CursorHolder.GetValue()
+        Me.FirstPhotoEdit.Cursor = System.Windows.Forms.Cursors.Hand
         Me.FirstPhotoEdit.Dock = CType(ResourceBlob.ReadInt32(2224), System.Windows.Forms.DockStyle)
-        Me.FirstPhotoEdit.EditValue = SingletonHolder24.GetValue()
+        Me.FirstPhotoEdit.EditValue = ImageResources.InventoryFLAG
         Me.FirstPhotoEdit.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(2228), ResourceBlob.ReadInt32(2232))
         Me.FirstPhotoEdit.Name = ResourceStrings.ReadString(4756)
-        Me.FirstPhotoEdit.Properties.Appearance.BackColor = SingletonHolder53.GetValue()
+        Me.FirstPhotoEdit.Properties.Appearance.BackColor = System.Drawing.Color.White
         Me.FirstPhotoEdit.Properties.Appearance.Options.UseBackColor = ResourceBlob.ReadInt32(2236) <> 0
         Me.FirstPhotoEdit.Properties.BorderStyle = CType(ResourceBlob.ReadInt32(2240), DevExpress.XtraEditors.Controls.BorderStyles)
         Me.FirstPhotoEdit.Properties.PictureAlignment = CType(ResourceBlob.ReadInt32(2244), System.Drawing.ContentAlignment)
@@ -598,13 +598,13 @@ Partial Class frmMain
         '
         'SecondPhotoEdit
         '
-        Me.SecondPhotoEdit.BackgroundImage = SingletonHolder0712.GetValue()
+        Me.SecondPhotoEdit.BackgroundImage = ImageResources.ProcessControl
         Me.SecondPhotoEdit.BackgroundImageLayout = CType(ResourceBlob.ReadInt32(2848), System.Windows.Forms.ImageLayout)
         Me.SecondPhotoEdit.Dock = CType(ResourceBlob.ReadInt32(2852), System.Windows.Forms.DockStyle)
-        Me.SecondPhotoEdit.EditValue = SingletonHolder152.GetValue()
+        Me.SecondPhotoEdit.EditValue = ImageResources.ProcessControlFlag
         Me.SecondPhotoEdit.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(2856), ResourceBlob.ReadInt32(2860))
         Me.SecondPhotoEdit.Name = ResourceStrings.ReadString(5066)
-        Me.SecondPhotoEdit.Properties.Appearance.BackColor = SingletonHolder53.GetValue()
+        Me.SecondPhotoEdit.Properties.Appearance.BackColor = System.Drawing.Color.White
         Me.SecondPhotoEdit.Properties.Appearance.Options.UseBackColor = ResourceBlob.ReadInt32(2864) <> 0
         Me.SecondPhotoEdit.Properties.BorderStyle = CType(ResourceBlob.ReadInt32(2868), DevExpress.XtraEditors.Controls.BorderStyles)
         Me.SecondPhotoEdit.Properties.PictureAlignment = CType(ResourceBlob.ReadInt32(2872), System.Drawing.ContentAlignment)
@@ -615,11 +615,11 @@ Partial Class frmMain
         '
         'SecondButton
         '
-        Me.SecondButton.BackColor = SingletonHolder084.GetValue()
+        Me.SecondButton.BackColor = System.Drawing.Color.WhiteSmoke
         Me.SecondButton.FlatStyle = CType(ResourceBlob.ReadInt32(2896), System.Windows.Forms.FlatStyle)
         Me.SecondButton.Font = New System.Drawing.Font(ResourceStrings.ReadString(1915), ResourceBlob.ReadSingle(2900), CType(ResourceBlob.ReadInt32(2904), System.Drawing.FontStyle), CType(ResourceBlob.ReadInt32(2908), System.Drawing.GraphicsUnit), CByte(ResourceBlob.ReadInt32(2912)))
-        Me.SecondButton.ForeColor = SingletonHolder012.GetValue()
-        Me.SecondButton.Image = SingletonHolder1252.GetValue()
+        Me.SecondButton.ForeColor = System.Drawing.Color.Black
+        Me.SecondButton.Image = ImageResources.StartGreen
         Me.SecondButton.ImageAlign = CType(ResourceBlob.ReadInt32(2916), System.Drawing.ContentAlignment)
         Me.SecondButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(2920), ResourceBlob.ReadInt32(2924))
         Me.SecondButton.Name = ResourceStrings.ReadString(5091)
@@ -633,7 +633,7 @@ Partial Class frmMain
         'HeaderPictureBox
         '
         Me.HeaderPictureBox.Anchor = CType(ResourceBlob.ReadInt32(2952), System.Windows.Forms.AnchorStyles)
-        Me.HeaderPictureBox.Image = SingletonHolder043.GetValue()
+        Me.HeaderPictureBox.Image = ImageResources.WoodTrackLogo
         Me.HeaderPictureBox.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(2956), ResourceBlob.ReadInt32(2960))
         Me.HeaderPictureBox.Name = ResourceStrings.ReadString(5157)
         Me.HeaderPictureBox.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(2964), ResourceBlob.ReadInt32(2968))
@@ -643,12 +643,12 @@ Partial Class frmMain
         '
         'PrimaryButton
         '
-        Me.PrimaryButton.BackColor = SingletonHolder084.GetValue()
+        Me.PrimaryButton.BackColor = System.Drawing.Color.WhiteSmoke
         Me.PrimaryButton.Enabled = ResourceBlob.ReadInt32(2984) <> 0
         Me.PrimaryButton.FlatStyle = CType(ResourceBlob.ReadInt32(2988), System.Windows.Forms.FlatStyle)
         Me.PrimaryButton.Font = New System.Drawing.Font(ResourceStrings.ReadString(1915), ResourceBlob.ReadSingle(2992), CType(ResourceBlob.ReadInt32(2996), System.Drawing.FontStyle), CType(ResourceBlob.ReadInt32(3000), System.Drawing.GraphicsUnit), CByte(ResourceBlob.ReadInt32(3004)))
-        Me.PrimaryButton.ForeColor = SingletonHolder012.GetValue()
-        Me.PrimaryButton.Image = SingletonHolder0182.GetValue()
+        Me.PrimaryButton.ForeColor = System.Drawing.Color.Black
+        Me.PrimaryButton.Image = ImageResources.StopRed
         Me.PrimaryButton.ImageAlign = CType(ResourceBlob.ReadInt32(3008), System.Drawing.ContentAlignment)
         Me.PrimaryButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(3012), ResourceBlob.ReadInt32(3016))
         Me.PrimaryButton.Name = ResourceStrings.ReadString(5180)
@@ -663,7 +663,7 @@ Partial Class frmMain
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(ResourceBlob.ReadSingle(3044), ResourceBlob.ReadSingle(3048))
         Me.AutoScaleMode = CType(ResourceBlob.ReadInt32(3052), System.Windows.Forms.AutoScaleMode)
-        Me.BackColor = FormColorHolder.GetValue()
+        Me.BackColor = System.Drawing.Color.White
         Me.ClientSize = New System.Drawing.Size(ResourceBlob.ReadInt32(3056), ResourceBlob.ReadInt32(3060))
         Me.ContextMenuStrip = Me.GridContextMenu
         Me.Controls.Add(Me.CountLabel)

@@ -163,8 +163,8 @@ Partial Public Class frmSpeedway
         'CaptionLabel
         '
         Me.CaptionLabel.AutoSize = ResourceBlob.ReadInt32(3648) <> 0
-        Me.CaptionLabel.BackColor = SingletonHolder23.Invoke()
-        Me.CaptionLabel.ForeColor = Axle.Invoke()
+        Me.CaptionLabel.BackColor = System.Drawing.Color.Transparent
+        Me.CaptionLabel.ForeColor = System.Drawing.Color.Black
         Me.CaptionLabel.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(3652), ResourceBlob.ReadInt32(3656))
         Me.CaptionLabel.Name = ResourceStrings.ReadString(5456)
         Me.CaptionLabel.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(3660), ResourceBlob.ReadInt32(3664))
@@ -201,7 +201,7 @@ Partial Public Class frmSpeedway
         '
         Me.CountLabel.AutoSize = ResourceBlob.ReadInt32(3748) <> 0
         Me.CountLabel.Font = New System.Drawing.Font(ResourceStrings.ReadString(1915), ResourceBlob.ReadSingle(3752), CType(ResourceBlob.ReadInt32(3756), System.Drawing.FontStyle), CType(ResourceBlob.ReadInt32(3760), System.Drawing.GraphicsUnit), CByte(ResourceBlob.ReadInt32(3764)))
-        Me.CountLabel.ForeColor = SingletonHolder143.Invoke()
+        Me.CountLabel.ForeColor = System.Drawing.Color.Blue
         Me.CountLabel.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(3768), ResourceBlob.ReadInt32(3772))
         Me.CountLabel.Name = ResourceStrings.ReadString(1956)
         Me.CountLabel.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(3776), ResourceBlob.ReadInt32(3780))
