@@ -49,9 +49,9 @@ Public Class ReaderSetupTests
 
     Private Shared Sub StartReading(ByVal f As frmSpeedway, ByVal rdr As ReaderStandIn, ByVal Tags As Integer)
         Dim mark As Integer = rdr.Lines.Count
-        f.ClearButton.PerformClick()
-        Assert.True(WaitUntil(Function() f.RefreshButton.Enabled AndAlso f.ControlPanel.Enabled))
-        f.RefreshButton.PerformClick()
+        f.ConnectButton.PerformClick()
+        Assert.True(WaitUntil(Function() f.ReadTestButton.Enabled AndAlso f.ControlPanel.Enabled))
+        f.ReadTestButton.PerformClick()
         Assert.True(Printed(rdr, mark, "rospec 1 started"))
         Assert.True(WaitUntil(Function() f.ResultsListBox.Items.Count = Tags))
     End Sub
@@ -84,11 +84,11 @@ Public Class ReaderSetupTests
     Public Sub Ping_LocalReaderFound_UnresolvableHostShowsError()
         Using f As frmSpeedway = Open()
             f.HostTextBox.Text = "127.0.0.1"
-            f.ResetButton.PerformClick()
+            f.PingButton.PerformClick()
             Assert.Equal("Reader found", f.CaptionLabel.Text)
             f.HostTextBox.Text = "no-such-reader.invalid"
             Assert.Equal("", f.CaptionLabel.Text)
-            f.ResetButton.PerformClick()
+            f.PingButton.PerformClick()
             Assert.Equal("Connection error", f.CaptionLabel.Text)
         End Using
     End Sub
@@ -102,7 +102,7 @@ Public Class ReaderSetupTests
             StartReading(f, rdr, 2)
             Assert.True(Printed(rdr, 0, "antenna 1 power 25.50 dBm", "antenna 2 power 26.75 dBm", "antenna 3 power 30.00 dBm", "antenna 4 power 12.25 dBm"))
             Assert.Equal(12.25, AppSettings.Ant4Power_dBm)
-            Assert.Equal({"Disconnect", "Stop"}, {f.ClearButton.Text, f.RefreshButton.Text})
+            Assert.Equal({"Disconnect", "Stop"}, {f.ConnectButton.Text, f.ReadTestButton.Text})
             f.CancelButton.PerformClick()
             Assert.True(Printed(rdr, 0, "connection closed"))
 
@@ -110,17 +110,17 @@ Public Class ReaderSetupTests
                 StartReading(g, rdr, 2)
                 Assert.Equal({BLUE_TAG, ORANGE_TAG}, g.ResultsListBox.Items.Cast(Of String)().OrderBy(Function(t) t))
                 Dim mark As Integer = rdr.Lines.Count
-                g.RefreshButton.PerformClick()
+                g.ReadTestButton.PerformClick()
                 Assert.True(Printed(rdr, mark, "rospec 1 stopped"))
-                Assert.NotEqual("Stop", g.RefreshButton.Text)
+                Assert.NotEqual("Stop", g.ReadTestButton.Text)
                 Dim sw As Stopwatch = Stopwatch.StartNew()
                 Assert.Equal(2, g.ResultsListBox.Items.Count)
                 Assert.True(WaitUntil(Function() g.ResultsListBox.Items.Count = 0, 7000))
                 Assert.InRange(sw.ElapsedMilliseconds, 4000, 7000)
-                g.ClearButton.PerformClick()
+                g.ConnectButton.PerformClick()
                 Assert.True(Printed(rdr, mark, "connection closed"))
-                Assert.Equal("Connect", g.ClearButton.Text)
-                Assert.False(g.RefreshButton.Enabled OrElse g.ControlPanel.Enabled)
+                Assert.Equal("Connect", g.ConnectButton.Text)
+                Assert.False(g.ReadTestButton.Enabled OrElse g.ControlPanel.Enabled)
             End Using
         End Using
     End Sub
@@ -141,7 +141,7 @@ Public Class ReaderSetupTests
 
                 mark = rdr.Lines.Count
                 f.Antenna2Enabled.Checked = False : f.Antenna4Enabled.Checked = False
-                f.ExportButton.PerformClick()
+                f.SetAntennasButton.PerformClick()
                 Assert.True(Printed(rdr, mark, "rospec 1 added antennas 1,3", "rospec 1 started"))
                 Assert.Equal(CByte(5), AppSettings.Antennas)
                 Assert.True(WaitUntil(Function() f.ResultsListBox.Items.Count = 2 AndAlso Not f.ResultsListBox.Items.Contains(ORANGE_TAG)))
@@ -169,7 +169,7 @@ Public Class ReaderSetupTests
         ' A small folder of its own: Mono's dialog starts in ~/Desktop (which may not exist), and
         ' closing it while it still lists a large folder can hang it.
         f.FileDialog.InitialDirectory = IO.Path.GetDirectoryName(If(FileName, f.LocationTextBox.Text))
-        f.HelpButton.PerformClick()
+        f.BrowseButton.PerformClick()
         t.Dispose()
     End Sub
 

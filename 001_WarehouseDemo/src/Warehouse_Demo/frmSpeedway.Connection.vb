@@ -6,7 +6,7 @@ Partial Public Class frmSpeedway
 
     Protected Overrides Sub OnFormClosing(ByVal e As System.Windows.Forms.FormClosingEventArgs)
         MyBase.OnFormClosing(e)
-        ' Reader exists only after the first ApplyReaderSettings call.
+        ' Reader exists only after the first OnConnectClick call.
         If (Not Reader Is Nothing) Then
             Reader.Disconnect()
         End If
@@ -39,27 +39,27 @@ Partial Public Class frmSpeedway
 
         Select Case newState
             Case LLRPControl.CtrlState.Idle
-                ClearButton.Enabled = True
-                CountLabel.Text = "Idle"
-                RefreshButton.Enabled = True
+                ConnectButton.Enabled = True
+                ReaderStatusLabel.Text = "Idle"
+                ReadTestButton.Enabled = True
                 ControlPanel.Enabled = True
             Case LLRPControl.CtrlState.ReadingTag, LLRPControl.CtrlState.Inventory
-                CountLabel.Text = "Reading Tags..."
+                ReaderStatusLabel.Text = "Reading Tags..."
             Case LLRPControl.CtrlState.Initializing
-                CountLabel.Text = "Being Configured..."
+                ReaderStatusLabel.Text = "Being Configured..."
             Case LLRPControl.CtrlState.Faulted
-                CountLabel.Text = "Faulted"
+                ReaderStatusLabel.Text = "Faulted"
             ' This shows the same text as Idle but locks the controls, where Idle re-enables them.
             Case LLRPControl.CtrlState.Stopped
-                CountLabel.Text = "Idle"
-                RefreshButton.Enabled = False
+                ReaderStatusLabel.Text = "Idle"
+                ReadTestButton.Enabled = False
                 ControlPanel.Enabled = False
             Case Else
                 ' do nothing
         End Select
     End Sub
 
-    Private Sub OnConnectClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResetButton.Click
+    Private Sub OnPingClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PingButton.Click
         Try
             CaptionLabel.Text = "" ' Clear any messages from an earlier attempt
 
@@ -77,10 +77,10 @@ Partial Public Class frmSpeedway
             CaptionLabel.Text = "Connection error"
         End Try
     End Sub
-    Private Sub OnClearClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles HostTextBox.TextChanged
+    Private Sub OnHostTextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HostTextBox.TextChanged
         CaptionLabel.Text = ""
     End Sub
-    Private Sub ApplyReaderSettings(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClearButton.Click
+    Private Sub OnConnectClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ConnectButton.Click
         ' The reader is built once from the host text, so later edits to HostTextBox do not reach
         ' it.
         If (Reader Is Nothing) Then
@@ -89,7 +89,7 @@ Partial Public Class frmSpeedway
 
         If (Reader.IsConnected) Then
             Dim disconnected As Boolean = Reader.Disconnect()
-            ClearButton.Text = "Connect"
+            ConnectButton.Text = "Connect"
         Else
             ' The powers are saved before Connect, so they persist even if connecting throws. CDbl
             ' keeps a fractional power such as 25.5.
@@ -98,7 +98,7 @@ Partial Public Class frmSpeedway
             My.Settings.Ant3Power_dBm = CDbl(Antenna3Power.Value)
             My.Settings.Ant4Power_dBm = CDbl(Antenna4Power.Value)
             Reader.Connect()
-            ClearButton.Text = "Disconnect"
+            ConnectButton.Text = "Disconnect"
             Reader.SetAntennaProperties(1, My.Settings.Ant1Power_dBm)
             Reader.SetAntennaProperties(2, My.Settings.Ant2Power_dBm)
             Reader.SetAntennaProperties(3, My.Settings.Ant3Power_dBm)
@@ -107,15 +107,15 @@ Partial Public Class frmSpeedway
         End If
 
     End Sub
-    Private Sub OnStartStopClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshButton.Click
-        ' Reader is created only in ApplyReaderSettings, so clicking here before that throws
+    Private Sub OnStartStopClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReadTestButton.Click
+        ' Reader is created only in OnConnectClick, so clicking here before that throws
         ' NullReferenceException.
         If (Not (Reader.IsInventoryRunning)) Then
             Reader.StartInventory()
-            RefreshButton.Text = "Stop"
+            ReadTestButton.Text = "Stop"
         Else
             Reader.StopInventory()
-            RefreshButton.Text = App.Singletons.ResourceStrings.ReadString(5559)
+            ReadTestButton.Text = App.Singletons.ResourceStrings.ReadString(5559)
         End If
     End Sub
     Private Sub StartPolling(ByVal sender As System.Object)

@@ -9,12 +9,12 @@ Partial Public Class frmSpeedway
     Friend Shadows WithEvents CancelButton As System.Windows.Forms.Button
     Friend WithEvents HostTextBox As System.Windows.Forms.TextBox
     Friend WithEvents TitleLabel As System.Windows.Forms.Label
-    Friend WithEvents ResetButton As System.Windows.Forms.Button
+    Friend WithEvents PingButton As System.Windows.Forms.Button
     Friend WithEvents CaptionLabel As System.Windows.Forms.Label
-    Friend WithEvents ClearButton As System.Windows.Forms.Button
+    Friend WithEvents ConnectButton As System.Windows.Forms.Button
     Friend WithEvents ResultsListBox As System.Windows.Forms.ListBox
-    Friend WithEvents RefreshButton As System.Windows.Forms.Button
-    Friend WithEvents CountLabel As System.Windows.Forms.Label
+    Friend WithEvents ReadTestButton As System.Windows.Forms.Button
+    Friend WithEvents ReaderStatusLabel As System.Windows.Forms.Label
     Friend WithEvents ControlPanel As System.Windows.Forms.Panel
     Friend WithEvents Antenna4Power As System.Windows.Forms.NumericUpDown
     Friend WithEvents HintLabel As System.Windows.Forms.Label
@@ -25,10 +25,10 @@ Partial Public Class frmSpeedway
     Friend WithEvents ErrorLabel As System.Windows.Forms.Label
     Friend WithEvents Antenna2Power As System.Windows.Forms.NumericUpDown
     Friend WithEvents NoteLabel As System.Windows.Forms.Label
-    Friend WithEvents PrintButton As System.Windows.Forms.Button
+    Friend WithEvents ReadStatusButton As System.Windows.Forms.Button
     Friend WithEvents SaveButton As System.Windows.Forms.Button
-    Friend WithEvents ExportButton As System.Windows.Forms.Button
-    Friend WithEvents ImportButton As System.Windows.Forms.Button
+    Friend WithEvents SetAntennasButton As System.Windows.Forms.Button
+    Friend WithEvents StopButton As System.Windows.Forms.Button
     Friend WithEvents FilterGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents AntennaLed4 As System.Windows.Forms.PictureBox
     Friend WithEvents AntennaLed3 As System.Windows.Forms.PictureBox
@@ -39,7 +39,7 @@ Partial Public Class frmSpeedway
     Friend WithEvents Antenna2Enabled As System.Windows.Forms.CheckBox
     Friend WithEvents Antenna1Enabled As System.Windows.Forms.CheckBox
     Friend WithEvents LocationTextBox As System.Windows.Forms.TextBox
-    Friend Shadows WithEvents HelpButton As System.Windows.Forms.Button
+    Friend WithEvents BrowseButton As System.Windows.Forms.Button
     Friend WithEvents FileDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents ThresholdLabel As System.Windows.Forms.Label
     Friend WithEvents ActiveCheckBox As System.Windows.Forms.CheckBox
@@ -51,12 +51,12 @@ Partial Public Class frmSpeedway
         Me.CancelButton = New System.Windows.Forms.Button()
         Me.HostTextBox = New System.Windows.Forms.TextBox()
         Me.TitleLabel = New System.Windows.Forms.Label()
-        Me.ResetButton = New System.Windows.Forms.Button()
+        Me.PingButton = New System.Windows.Forms.Button()
         Me.CaptionLabel = New System.Windows.Forms.Label()
-        Me.ClearButton = New System.Windows.Forms.Button()
+        Me.ConnectButton = New System.Windows.Forms.Button()
         Me.ResultsListBox = New System.Windows.Forms.ListBox()
-        Me.RefreshButton = New System.Windows.Forms.Button()
-        Me.CountLabel = New System.Windows.Forms.Label()
+        Me.ReadTestButton = New System.Windows.Forms.Button()
+        Me.ReaderStatusLabel = New System.Windows.Forms.Label()
         Me.ControlPanel = New System.Windows.Forms.Panel()
         Me.Antenna4Power = New System.Windows.Forms.NumericUpDown()
         Me.HintLabel = New System.Windows.Forms.Label()
@@ -67,10 +67,10 @@ Partial Public Class frmSpeedway
         Me.ErrorLabel = New System.Windows.Forms.Label()
         Me.Antenna2Power = New System.Windows.Forms.NumericUpDown()
         Me.NoteLabel = New System.Windows.Forms.Label()
-        Me.PrintButton = New System.Windows.Forms.Button()
+        Me.ReadStatusButton = New System.Windows.Forms.Button()
         Me.SaveButton = New System.Windows.Forms.Button()
-        Me.ExportButton = New System.Windows.Forms.Button()
-        Me.ImportButton = New System.Windows.Forms.Button()
+        Me.SetAntennasButton = New System.Windows.Forms.Button()
+        Me.StopButton = New System.Windows.Forms.Button()
         Me.FilterGroupBox = New System.Windows.Forms.GroupBox()
         Me.AntennaLed4 = New System.Windows.Forms.PictureBox()
         Me.AntennaLed3 = New System.Windows.Forms.PictureBox()
@@ -81,7 +81,7 @@ Partial Public Class frmSpeedway
         Me.Antenna2Enabled = New System.Windows.Forms.CheckBox()
         Me.Antenna1Enabled = New System.Windows.Forms.CheckBox()
         Me.LocationTextBox = New System.Windows.Forms.TextBox()
-        Me.HelpButton = New System.Windows.Forms.Button()
+        Me.BrowseButton = New System.Windows.Forms.Button()
         Me.FileDialog = New System.Windows.Forms.OpenFileDialog()
         Me.ThresholdLabel = New System.Windows.Forms.Label()
         Me.ActiveCheckBox = New System.Windows.Forms.CheckBox()
@@ -151,14 +151,14 @@ Partial Public Class frmSpeedway
         Me.TitleLabel.TabIndex = ResourceBlob.ReadInt32(3620)
         Me.TitleLabel.Text = ResourceStrings.ReadString(5411)
         '
-        'ResetButton
+        'PingButton
         '
-        Me.ResetButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(3624), ResourceBlob.ReadInt32(3628))
-        Me.ResetButton.Name = ResourceStrings.ReadString(5432)
-        Me.ResetButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(3632), ResourceBlob.ReadInt32(3636))
-        Me.ResetButton.TabIndex = ResourceBlob.ReadInt32(3640)
-        Me.ResetButton.Text = ResourceStrings.ReadString(5447)
-        Me.ResetButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(3644) <> 0
+        Me.PingButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(3624), ResourceBlob.ReadInt32(3628))
+        Me.PingButton.Name = ResourceStrings.ReadString(5432)
+        Me.PingButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(3632), ResourceBlob.ReadInt32(3636))
+        Me.PingButton.TabIndex = ResourceBlob.ReadInt32(3640)
+        Me.PingButton.Text = ResourceStrings.ReadString(5447)
+        Me.PingButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(3644) <> 0
         '
         'CaptionLabel
         '
@@ -170,14 +170,14 @@ Partial Public Class frmSpeedway
         Me.CaptionLabel.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(3660), ResourceBlob.ReadInt32(3664))
         Me.CaptionLabel.TabIndex = ResourceBlob.ReadInt32(3668)
         '
-        'ClearButton
+        'ConnectButton
         '
-        Me.ClearButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(3672), ResourceBlob.ReadInt32(3676))
-        Me.ClearButton.Name = ResourceStrings.ReadString(5483)
-        Me.ClearButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(3680), ResourceBlob.ReadInt32(3684))
-        Me.ClearButton.TabIndex = ResourceBlob.ReadInt32(3688)
-        Me.ClearButton.Text = ResourceStrings.ReadString(5504)
-        Me.ClearButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(3692) <> 0
+        Me.ConnectButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(3672), ResourceBlob.ReadInt32(3676))
+        Me.ConnectButton.Name = ResourceStrings.ReadString(5483)
+        Me.ConnectButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(3680), ResourceBlob.ReadInt32(3684))
+        Me.ConnectButton.TabIndex = ResourceBlob.ReadInt32(3688)
+        Me.ConnectButton.Text = ResourceStrings.ReadString(5504)
+        Me.ConnectButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(3692) <> 0
         '
         'ResultsListBox
         '
@@ -187,26 +187,26 @@ Partial Public Class frmSpeedway
         Me.ResultsListBox.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(3708), ResourceBlob.ReadInt32(3712))
         Me.ResultsListBox.TabIndex = ResourceBlob.ReadInt32(3716)
         '
-        'RefreshButton
+        'ReadTestButton
         '
-        Me.RefreshButton.Enabled = ResourceBlob.ReadInt32(3720) <> 0
-        Me.RefreshButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(3724), ResourceBlob.ReadInt32(3728))
-        Me.RefreshButton.Name = ResourceStrings.ReadString(5536)
-        Me.RefreshButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(3732), ResourceBlob.ReadInt32(3736))
-        Me.RefreshButton.TabIndex = ResourceBlob.ReadInt32(3740)
-        Me.RefreshButton.Text = ResourceStrings.ReadString(5559)
-        Me.RefreshButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(3744) <> 0
+        Me.ReadTestButton.Enabled = ResourceBlob.ReadInt32(3720) <> 0
+        Me.ReadTestButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(3724), ResourceBlob.ReadInt32(3728))
+        Me.ReadTestButton.Name = ResourceStrings.ReadString(5536)
+        Me.ReadTestButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(3732), ResourceBlob.ReadInt32(3736))
+        Me.ReadTestButton.TabIndex = ResourceBlob.ReadInt32(3740)
+        Me.ReadTestButton.Text = ResourceStrings.ReadString(5559)
+        Me.ReadTestButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(3744) <> 0
         '
-        'CountLabel
+        'ReaderStatusLabel
         '
-        Me.CountLabel.AutoSize = ResourceBlob.ReadInt32(3748) <> 0
-        Me.CountLabel.Font = New System.Drawing.Font(ResourceStrings.ReadString(1915), ResourceBlob.ReadSingle(3752), CType(ResourceBlob.ReadInt32(3756), System.Drawing.FontStyle), CType(ResourceBlob.ReadInt32(3760), System.Drawing.GraphicsUnit), CByte(ResourceBlob.ReadInt32(3764)))
-        Me.CountLabel.ForeColor = System.Drawing.Color.Blue
-        Me.CountLabel.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(3768), ResourceBlob.ReadInt32(3772))
-        Me.CountLabel.Name = ResourceStrings.ReadString(1956)
-        Me.CountLabel.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(3776), ResourceBlob.ReadInt32(3780))
-        Me.CountLabel.TabIndex = ResourceBlob.ReadInt32(3784)
-        Me.CountLabel.Text = ResourceStrings.ReadString(1987)
+        Me.ReaderStatusLabel.AutoSize = ResourceBlob.ReadInt32(3748) <> 0
+        Me.ReaderStatusLabel.Font = New System.Drawing.Font(ResourceStrings.ReadString(1915), ResourceBlob.ReadSingle(3752), CType(ResourceBlob.ReadInt32(3756), System.Drawing.FontStyle), CType(ResourceBlob.ReadInt32(3760), System.Drawing.GraphicsUnit), CByte(ResourceBlob.ReadInt32(3764)))
+        Me.ReaderStatusLabel.ForeColor = System.Drawing.Color.Blue
+        Me.ReaderStatusLabel.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(3768), ResourceBlob.ReadInt32(3772))
+        Me.ReaderStatusLabel.Name = ResourceStrings.ReadString(1956)
+        Me.ReaderStatusLabel.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(3776), ResourceBlob.ReadInt32(3780))
+        Me.ReaderStatusLabel.TabIndex = ResourceBlob.ReadInt32(3784)
+        Me.ReaderStatusLabel.Text = ResourceStrings.ReadString(1987)
         '
         'ControlPanel
         '
@@ -402,15 +402,15 @@ Partial Public Class frmSpeedway
         Me.NoteLabel.TabIndex = ResourceBlob.ReadInt32(4664)
         Me.NoteLabel.Text = ResourceStrings.ReadString(6049)
         '
-        'PrintButton
+        'ReadStatusButton
         '
-        Me.PrintButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(4668), ResourceBlob.ReadInt32(4672))
-        Me.PrintButton.Name = ResourceStrings.ReadString(6080)
-        Me.PrintButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(4676), ResourceBlob.ReadInt32(4680))
-        Me.PrintButton.TabIndex = ResourceBlob.ReadInt32(4684)
-        Me.PrintButton.Text = ResourceStrings.ReadString(6107)
-        Me.PrintButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(4688) <> 0
-        Me.PrintButton.Visible = ResourceBlob.ReadInt32(4692) <> 0
+        Me.ReadStatusButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(4668), ResourceBlob.ReadInt32(4672))
+        Me.ReadStatusButton.Name = ResourceStrings.ReadString(6080)
+        Me.ReadStatusButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(4676), ResourceBlob.ReadInt32(4680))
+        Me.ReadStatusButton.TabIndex = ResourceBlob.ReadInt32(4684)
+        Me.ReadStatusButton.Text = ResourceStrings.ReadString(6107)
+        Me.ReadStatusButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(4688) <> 0
+        Me.ReadStatusButton.Visible = ResourceBlob.ReadInt32(4692) <> 0
         '
         'SaveButton
         '
@@ -422,27 +422,27 @@ Partial Public Class frmSpeedway
         Me.SaveButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(4716) <> 0
         Me.SaveButton.Visible = ResourceBlob.ReadInt32(4720) <> 0
         '
-        'ExportButton
+        'SetAntennasButton
         '
-        Me.ExportButton.Anchor = CType(ResourceBlob.ReadInt32(4724), System.Windows.Forms.AnchorStyles)
-        Me.ExportButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(4728), ResourceBlob.ReadInt32(4732))
-        Me.ExportButton.Name = ResourceStrings.ReadString(6184)
-        Me.ExportButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(4736), ResourceBlob.ReadInt32(4740))
-        Me.ExportButton.TabIndex = ResourceBlob.ReadInt32(4744)
-        Me.ExportButton.Text = ResourceStrings.ReadString(6211)
-        Me.ExportButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(4748) <> 0
-        Me.ExportButton.Visible = ResourceBlob.ReadInt32(4752) <> 0
+        Me.SetAntennasButton.Anchor = CType(ResourceBlob.ReadInt32(4724), System.Windows.Forms.AnchorStyles)
+        Me.SetAntennasButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(4728), ResourceBlob.ReadInt32(4732))
+        Me.SetAntennasButton.Name = ResourceStrings.ReadString(6184)
+        Me.SetAntennasButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(4736), ResourceBlob.ReadInt32(4740))
+        Me.SetAntennasButton.TabIndex = ResourceBlob.ReadInt32(4744)
+        Me.SetAntennasButton.Text = ResourceStrings.ReadString(6211)
+        Me.SetAntennasButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(4748) <> 0
+        Me.SetAntennasButton.Visible = ResourceBlob.ReadInt32(4752) <> 0
         '
-        'ImportButton
+        'StopButton
         '
-        Me.ImportButton.Anchor = CType(ResourceBlob.ReadInt32(4756), System.Windows.Forms.AnchorStyles)
-        Me.ImportButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(4760), ResourceBlob.ReadInt32(4764))
-        Me.ImportButton.Name = ResourceStrings.ReadString(6234)
-        Me.ImportButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(4768), ResourceBlob.ReadInt32(4772))
-        Me.ImportButton.TabIndex = ResourceBlob.ReadInt32(4776)
-        Me.ImportButton.Text = ResourceStrings.ReadString(6261)
-        Me.ImportButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(4780) <> 0
-        Me.ImportButton.Visible = ResourceBlob.ReadInt32(4784) <> 0
+        Me.StopButton.Anchor = CType(ResourceBlob.ReadInt32(4756), System.Windows.Forms.AnchorStyles)
+        Me.StopButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(4760), ResourceBlob.ReadInt32(4764))
+        Me.StopButton.Name = ResourceStrings.ReadString(6234)
+        Me.StopButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(4768), ResourceBlob.ReadInt32(4772))
+        Me.StopButton.TabIndex = ResourceBlob.ReadInt32(4776)
+        Me.StopButton.Text = ResourceStrings.ReadString(6261)
+        Me.StopButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(4780) <> 0
+        Me.StopButton.Visible = ResourceBlob.ReadInt32(4784) <> 0
         '
         'FilterGroupBox
         '
@@ -562,14 +562,14 @@ Partial Public Class frmSpeedway
         Me.LocationTextBox.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(5148), ResourceBlob.ReadInt32(5152))
         Me.LocationTextBox.TabIndex = ResourceBlob.ReadInt32(5156)
         '
-        'HelpButton
+        'BrowseButton
         '
-        Me.HelpButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(5160), ResourceBlob.ReadInt32(5164))
-        Me.HelpButton.Name = ResourceStrings.ReadString(6547)
-        Me.HelpButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(5168), ResourceBlob.ReadInt32(5172))
-        Me.HelpButton.TabIndex = ResourceBlob.ReadInt32(5176)
-        Me.HelpButton.Text = ResourceStrings.ReadString(6566)
-        Me.HelpButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(5180) <> 0
+        Me.BrowseButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(5160), ResourceBlob.ReadInt32(5164))
+        Me.BrowseButton.Name = ResourceStrings.ReadString(6547)
+        Me.BrowseButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(5168), ResourceBlob.ReadInt32(5172))
+        Me.BrowseButton.TabIndex = ResourceBlob.ReadInt32(5176)
+        Me.BrowseButton.Text = ResourceStrings.ReadString(6566)
+        Me.BrowseButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(5180) <> 0
         '
         'FileDialog
         '
@@ -604,20 +604,20 @@ Partial Public Class frmSpeedway
         Me.ClientSize = New System.Drawing.Size(ResourceBlob.ReadInt32(5252), ResourceBlob.ReadInt32(5256))
         Me.Controls.Add(Me.ActiveCheckBox)
         Me.Controls.Add(Me.ThresholdLabel)
-        Me.Controls.Add(Me.HelpButton)
-        Me.Controls.Add(Me.PrintButton)
+        Me.Controls.Add(Me.BrowseButton)
+        Me.Controls.Add(Me.ReadStatusButton)
         Me.Controls.Add(Me.LocationTextBox)
         Me.Controls.Add(Me.ControlPanel)
         Me.Controls.Add(Me.SaveButton)
-        Me.Controls.Add(Me.CountLabel)
-        Me.Controls.Add(Me.ExportButton)
-        Me.Controls.Add(Me.RefreshButton)
-        Me.Controls.Add(Me.ImportButton)
+        Me.Controls.Add(Me.ReaderStatusLabel)
+        Me.Controls.Add(Me.SetAntennasButton)
+        Me.Controls.Add(Me.ReadTestButton)
+        Me.Controls.Add(Me.StopButton)
         Me.Controls.Add(Me.ResultsListBox)
         Me.Controls.Add(Me.FilterGroupBox)
-        Me.Controls.Add(Me.ClearButton)
+        Me.Controls.Add(Me.ConnectButton)
         Me.Controls.Add(Me.CaptionLabel)
-        Me.Controls.Add(Me.ResetButton)
+        Me.Controls.Add(Me.PingButton)
         Me.Controls.Add(Me.HostTextBox)
         Me.Controls.Add(Me.MainLayout)
         Me.Controls.Add(Me.TitleLabel)

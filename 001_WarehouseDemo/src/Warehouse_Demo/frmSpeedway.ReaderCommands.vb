@@ -35,7 +35,7 @@ Partial Public Class frmSpeedway
         End If
     End Sub
 
-    Private Sub OnStopClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ImportButton.Click
+    Private Sub OnStopClicked(ByVal sender As Object, ByVal e As EventArgs) Handles StopButton.Click
         Dim wasDisconnected As Boolean = (Reader.IsConnected = False)
         If wasDisconnected Then
             Dim connected As Boolean = Reader.Connect(3000)
@@ -46,7 +46,7 @@ Partial Public Class frmSpeedway
         End If
     End Sub
 
-    Private Sub OnSendOptionsClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ExportButton.Click
+    Private Sub OnSendOptionsClicked(ByVal sender As Object, ByVal e As EventArgs) Handles SetAntennasButton.Click
         Dim antennas As Byte
         Dim wasDisconnected As Boolean = (Reader.IsConnected = False)
         If wasDisconnected Then
@@ -80,7 +80,7 @@ Partial Public Class frmSpeedway
         End If
     End Sub
 
-    Private Sub OnReadStatusClicked(ByVal sender As Object, ByVal e As EventArgs) Handles PrintButton.Click
+    Private Sub OnReadStatusClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ReadStatusButton.Click
         Dim wasDisconnected As Boolean = (Reader.IsConnected = False)
         If wasDisconnected Then
             Dim connected As Boolean = Reader.Connect(3000)
@@ -91,7 +91,7 @@ Partial Public Class frmSpeedway
         End If
     End Sub
 
-    Private Sub OnLoadFileClicked(ByVal sender As Object, ByVal e As EventArgs) Handles HelpButton.Click
+    Private Sub OnLoadFileClicked(ByVal sender As Object, ByVal e As EventArgs) Handles BrowseButton.Click
         Try
             If FileDialog.ShowDialog() = DialogResult.OK Then LocationTextBox.Text = FileDialog.FileName
         Catch exception1 As Exception
