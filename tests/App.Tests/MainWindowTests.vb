@@ -29,7 +29,7 @@ Public Class MainWindowTests
     Private Shared Function StartReading(ByVal stand As ReaderStandIn) As frmMain
         Dim f As New frmMain()
         f.Show()
-        f.SecondButton.PerformClick()
+        f.StartReadingButton.PerformClick()
         Assert.True(stand.WaitFor("rospec 1 started"))
         Return f
     End Function
@@ -62,8 +62,8 @@ Public Class MainWindowTests
                     Assert.Contains("antenna " & p & " dBm", stand.Lines)
                 Next
                 Assert.True(WarehouseRunning(f))
-                Assert.False(f.SecondButton.Enabled)
-                Assert.True(f.PrimaryButton.Enabled)
+                Assert.False(f.StartReadingButton.Enabled)
+                Assert.True(f.StopReadingButton.Enabled)
 
                 Dim blue As Image = Associations(f)(BLUE_TAG).TagImage, orange As Image = Associations(f)(ORANGE_TAG).TagImage
                 Assert.True(WaitUntil(Function() Box(f, 1, 1).Image Is blue AndAlso Box(f, 3, 1).Image Is orange))
@@ -86,20 +86,20 @@ Public Class MainWindowTests
             Dim f As frmMain = StartReading(stand)
             Try
                 Assert.True(WaitUntil(Function() Box(f, 2, 1).Image IsNot Nothing))
-                f.PrimaryButton.PerformClick()
+                f.StopReadingButton.PerformClick()
                 Assert.True(stand.WaitFor("rospec 1 stopped"))
                 Assert.True(stand.WaitFor("connection closed"))
                 Assert.Null(Reader(f))
                 Assert.False(WarehouseRunning(f))
-                Assert.True(f.SecondButton.Enabled)
-                Assert.False(f.PrimaryButton.Enabled)
+                Assert.True(f.StartReadingButton.Enabled)
+                Assert.False(f.StopReadingButton.Enabled)
 
-                f.SecondButton.PerformClick()
+                f.StartReadingButton.PerformClick()
                 Assert.True(WaitUntil(Function() stand.Lines.Where(Function(l) l = "rospec 1 started").Count() = 2))
                 Assert.True(WarehouseRunning(f))
                 Assert.True(WaitUntil(Function() Box(f, 2, 1).Image IsNot Nothing))
-                Assert.False(f.SecondButton.Enabled)
-                Assert.True(f.PrimaryButton.Enabled)
+                Assert.False(f.StartReadingButton.Enabled)
+                Assert.True(f.StopReadingButton.Enabled)
             Finally
                 f.Close()
             End Try
@@ -115,7 +115,7 @@ Public Class MainWindowTests
                 Dim ui As Integer = Thread.CurrentThread.ManagedThreadId
                 Dim threads As New List(Of Integer)
                 AddHandler f.TitleLabel.TextChanged, Sub() threads.Add(Thread.CurrentThread.ManagedThreadId)
-                AddHandler f.SecondButton.EnabledChanged, Sub() threads.Add(Thread.CurrentThread.ManagedThreadId)
+                AddHandler f.StartReadingButton.EnabledChanged, Sub() threads.Add(Thread.CurrentThread.ManagedThreadId)
                 ' Idle after STOP comes from the reader's receive thread and resets the title.
                 Dim rc As LLRPControl = Reader(f)
                 f.TitleLabel.Text = "-"
@@ -123,7 +123,7 @@ Public Class MainWindowTests
                 Assert.True(WaitUntil(Function() f.TitleLabel.Text = ""))
                 ' Stopped raised off the UI thread (the reader closed by another thread).
                 Dim closer As New Thread(Sub() rc.Disconnect()) : closer.Start()
-                Assert.True(WaitUntil(Function() f.SecondButton.Enabled AndAlso Not f.PrimaryButton.Enabled))
+                Assert.True(WaitUntil(Function() f.StartReadingButton.Enabled AndAlso Not f.StopReadingButton.Enabled))
                 Assert.True(stand.WaitFor("connection closed"))
                 Assert.All(threads, Sub(id) Assert.Equal(ui, id))
             Finally

@@ -52,9 +52,9 @@ Partial Class frmMain
         Me.SlotPicture10 = New System.Windows.Forms.PictureBox()
         Me.SeventhPictureBox = New System.Windows.Forms.PictureBox()
         Me.SecondPhotoEdit = New DevExpress.XtraEditors.PictureEdit()
-        Me.SecondButton = New System.Windows.Forms.Button()
+        Me.StartReadingButton = New System.Windows.Forms.Button()
         Me.HeaderPictureBox = New System.Windows.Forms.PictureBox()
-        Me.PrimaryButton = New System.Windows.Forms.Button()
+        Me.StopReadingButton = New System.Windows.Forms.Button()
         Me.GridContextMenu.SuspendLayout()
         Me.MainLayoutPanel.SuspendLayout()
         Me.FourthLayoutPanel.SuspendLayout()
@@ -613,22 +613,22 @@ Partial Class frmMain
         Me.SecondPhotoEdit.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(2884), ResourceBlob.ReadInt32(2888))
         Me.SecondPhotoEdit.TabIndex = ResourceBlob.ReadInt32(2892)
         '
-        'SecondButton
+        'StartReadingButton
         '
-        Me.SecondButton.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.SecondButton.FlatStyle = CType(ResourceBlob.ReadInt32(2896), System.Windows.Forms.FlatStyle)
-        Me.SecondButton.Font = New System.Drawing.Font(ResourceStrings.ReadString(1915), ResourceBlob.ReadSingle(2900), CType(ResourceBlob.ReadInt32(2904), System.Drawing.FontStyle), CType(ResourceBlob.ReadInt32(2908), System.Drawing.GraphicsUnit), CByte(ResourceBlob.ReadInt32(2912)))
-        Me.SecondButton.ForeColor = System.Drawing.Color.Black
-        Me.SecondButton.Image = ImageResources.StartGreen
-        Me.SecondButton.ImageAlign = CType(ResourceBlob.ReadInt32(2916), System.Drawing.ContentAlignment)
-        Me.SecondButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(2920), ResourceBlob.ReadInt32(2924))
-        Me.SecondButton.Name = ResourceStrings.ReadString(5091)
-        Me.SecondButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(2928), ResourceBlob.ReadInt32(2932))
-        Me.SecondButton.TabIndex = ResourceBlob.ReadInt32(2936)
-        Me.SecondButton.Text = ResourceStrings.ReadString(5126)
-        Me.SecondButton.TextAlign = CType(ResourceBlob.ReadInt32(2940), System.Drawing.ContentAlignment)
-        Me.SecondButton.TextImageRelation = CType(ResourceBlob.ReadInt32(2944), System.Windows.Forms.TextImageRelation)
-        Me.SecondButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(2948) <> 0
+        Me.StartReadingButton.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.StartReadingButton.FlatStyle = CType(ResourceBlob.ReadInt32(2896), System.Windows.Forms.FlatStyle)
+        Me.StartReadingButton.Font = New System.Drawing.Font(ResourceStrings.ReadString(1915), ResourceBlob.ReadSingle(2900), CType(ResourceBlob.ReadInt32(2904), System.Drawing.FontStyle), CType(ResourceBlob.ReadInt32(2908), System.Drawing.GraphicsUnit), CByte(ResourceBlob.ReadInt32(2912)))
+        Me.StartReadingButton.ForeColor = System.Drawing.Color.Black
+        Me.StartReadingButton.Image = ImageResources.StartGreen
+        Me.StartReadingButton.ImageAlign = CType(ResourceBlob.ReadInt32(2916), System.Drawing.ContentAlignment)
+        Me.StartReadingButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(2920), ResourceBlob.ReadInt32(2924))
+        Me.StartReadingButton.Name = ResourceStrings.ReadString(5091)
+        Me.StartReadingButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(2928), ResourceBlob.ReadInt32(2932))
+        Me.StartReadingButton.TabIndex = ResourceBlob.ReadInt32(2936)
+        Me.StartReadingButton.Text = ResourceStrings.ReadString(5126)
+        Me.StartReadingButton.TextAlign = CType(ResourceBlob.ReadInt32(2940), System.Drawing.ContentAlignment)
+        Me.StartReadingButton.TextImageRelation = CType(ResourceBlob.ReadInt32(2944), System.Windows.Forms.TextImageRelation)
+        Me.StartReadingButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(2948) <> 0
         '
         'HeaderPictureBox
         '
@@ -641,23 +641,23 @@ Partial Class frmMain
         Me.HeaderPictureBox.TabIndex = ResourceBlob.ReadInt32(2976)
         Me.HeaderPictureBox.TabStop = ResourceBlob.ReadInt32(2980) <> 0
         '
-        'PrimaryButton
+        'StopReadingButton
         '
-        Me.PrimaryButton.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.PrimaryButton.Enabled = ResourceBlob.ReadInt32(2984) <> 0
-        Me.PrimaryButton.FlatStyle = CType(ResourceBlob.ReadInt32(2988), System.Windows.Forms.FlatStyle)
-        Me.PrimaryButton.Font = New System.Drawing.Font(ResourceStrings.ReadString(1915), ResourceBlob.ReadSingle(2992), CType(ResourceBlob.ReadInt32(2996), System.Drawing.FontStyle), CType(ResourceBlob.ReadInt32(3000), System.Drawing.GraphicsUnit), CByte(ResourceBlob.ReadInt32(3004)))
-        Me.PrimaryButton.ForeColor = System.Drawing.Color.Black
-        Me.PrimaryButton.Image = ImageResources.StopRed
-        Me.PrimaryButton.ImageAlign = CType(ResourceBlob.ReadInt32(3008), System.Drawing.ContentAlignment)
-        Me.PrimaryButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(3012), ResourceBlob.ReadInt32(3016))
-        Me.PrimaryButton.Name = ResourceStrings.ReadString(5180)
-        Me.PrimaryButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(3020), ResourceBlob.ReadInt32(3024))
-        Me.PrimaryButton.TabIndex = ResourceBlob.ReadInt32(3028)
-        Me.PrimaryButton.Text = ResourceStrings.ReadString(5195)
-        Me.PrimaryButton.TextAlign = CType(ResourceBlob.ReadInt32(3032), System.Drawing.ContentAlignment)
-        Me.PrimaryButton.TextImageRelation = CType(ResourceBlob.ReadInt32(3036), System.Windows.Forms.TextImageRelation)
-        Me.PrimaryButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(3040) <> 0
+        Me.StopReadingButton.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.StopReadingButton.Enabled = ResourceBlob.ReadInt32(2984) <> 0
+        Me.StopReadingButton.FlatStyle = CType(ResourceBlob.ReadInt32(2988), System.Windows.Forms.FlatStyle)
+        Me.StopReadingButton.Font = New System.Drawing.Font(ResourceStrings.ReadString(1915), ResourceBlob.ReadSingle(2992), CType(ResourceBlob.ReadInt32(2996), System.Drawing.FontStyle), CType(ResourceBlob.ReadInt32(3000), System.Drawing.GraphicsUnit), CByte(ResourceBlob.ReadInt32(3004)))
+        Me.StopReadingButton.ForeColor = System.Drawing.Color.Black
+        Me.StopReadingButton.Image = ImageResources.StopRed
+        Me.StopReadingButton.ImageAlign = CType(ResourceBlob.ReadInt32(3008), System.Drawing.ContentAlignment)
+        Me.StopReadingButton.Location = New System.Drawing.Point(ResourceBlob.ReadInt32(3012), ResourceBlob.ReadInt32(3016))
+        Me.StopReadingButton.Name = ResourceStrings.ReadString(5180)
+        Me.StopReadingButton.Size = New System.Drawing.Size(ResourceBlob.ReadInt32(3020), ResourceBlob.ReadInt32(3024))
+        Me.StopReadingButton.TabIndex = ResourceBlob.ReadInt32(3028)
+        Me.StopReadingButton.Text = ResourceStrings.ReadString(5195)
+        Me.StopReadingButton.TextAlign = CType(ResourceBlob.ReadInt32(3032), System.Drawing.ContentAlignment)
+        Me.StopReadingButton.TextImageRelation = CType(ResourceBlob.ReadInt32(3036), System.Windows.Forms.TextImageRelation)
+        Me.StopReadingButton.UseVisualStyleBackColor = ResourceBlob.ReadInt32(3040) <> 0
         '
         'frmMain
         '
@@ -667,11 +667,11 @@ Partial Class frmMain
         Me.ClientSize = New System.Drawing.Size(ResourceBlob.ReadInt32(3056), ResourceBlob.ReadInt32(3060))
         Me.ContextMenuStrip = Me.GridContextMenu
         Me.Controls.Add(Me.CountLabel)
-        Me.Controls.Add(Me.SecondButton)
+        Me.Controls.Add(Me.StartReadingButton)
         Me.Controls.Add(Me.FooterLabel)
         Me.Controls.Add(Me.HeaderPictureBox)
         Me.Controls.Add(Me.TitleLabel)
-        Me.Controls.Add(Me.PrimaryButton)
+        Me.Controls.Add(Me.StopReadingButton)
         Me.Controls.Add(Me.DetailLabel)
         Me.Controls.Add(Me.MainLayoutPanel)
         Me.FormBorderStyle = CType(ResourceBlob.ReadInt32(3064), System.Windows.Forms.FormBorderStyle)

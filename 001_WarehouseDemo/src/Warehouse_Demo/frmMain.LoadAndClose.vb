@@ -12,14 +12,14 @@ Partial Public Class frmMain
     Friend WithEvents SecondMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FirstMenuSeparator As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents HeaderPictureBox As System.Windows.Forms.PictureBox
-    Friend WithEvents PrimaryButton As System.Windows.Forms.Button
+    Friend WithEvents StopReadingButton As System.Windows.Forms.Button
     Friend WithEvents TitleLabel As System.Windows.Forms.Label
     Friend WithEvents ThirdMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SecondMenuSeparator As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents FourthMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FooterLabel As System.Windows.Forms.Label
     Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
-    Friend WithEvents SecondButton As System.Windows.Forms.Button
+    Friend WithEvents StartReadingButton As System.Windows.Forms.Button
     Friend WithEvents DetailLabel As System.Windows.Forms.Label
     Friend WithEvents FifthMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ThirdMenuSeparator As System.Windows.Forms.ToolStripSeparator

@@ -22,7 +22,7 @@ Partial Public Class frmMain
 #Region " Event Handlers "
     Private Sub OnSpeedwayButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SecondMenuItem.Click
         If (ReaderControl IsNot Nothing) Then
-            Call PrimaryButton.PerformClick()
+            Call StopReadingButton.PerformClick()
         End If
 
         Using _RFIDConfig As New frmSpeedway
@@ -47,7 +47,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub DisconnectReader(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrimaryButton.Click
+    Private Sub DisconnectReader(ByVal sender As Object, ByVal e As System.EventArgs) Handles StopReadingButton.Click
         Try
             DetailLabel.Text = ResourceStrings.ReadString(4336)
             ' Forces a repaint so the status text is visible before the shutdown calls run.
@@ -68,8 +68,8 @@ Partial Public Class frmMain
             If (_warehouse IsNot Nothing) Then
                 Dim _warehouseStopped As Boolean = _warehouse.Shutdown(ResourceBlob.ReadInt32(3136))
             End If
-            SecondButton.Enabled = (ResourceBlob.ReadInt32(3140) <> 0)
-            PrimaryButton.Enabled = (ResourceBlob.ReadInt32(3144) <> 0)
+            StartReadingButton.Enabled = (ResourceBlob.ReadInt32(3140) <> 0)
+            StopReadingButton.Enabled = (ResourceBlob.ReadInt32(3144) <> 0)
         Catch ex As Exception
             ' Any other failure during disconnect is reported in a message box and leaves the
             ' buttons unchanged.
@@ -124,8 +124,8 @@ Partial Public Class frmMain
                 ' alone.
                 Case LLRPControl.CtrlState.Stopped
                     TitleLabel.Text = ResourceStrings.ReadString(1987)
-                    SecondButton.Enabled = (ResourceBlob.ReadInt32(3184) <> 0)
-                    PrimaryButton.Enabled = (ResourceBlob.ReadInt32(3188) <> 0)
+                    StartReadingButton.Enabled = (ResourceBlob.ReadInt32(3184) <> 0)
+                    StopReadingButton.Enabled = (ResourceBlob.ReadInt32(3188) <> 0)
             End Select
         End If
     End Sub
@@ -140,7 +140,7 @@ Partial Public Class frmMain
 
     Private Sub EditAssociations(ByVal sender As Object, ByVal e As System.EventArgs) Handles FourthMenuItem.Click
         If (ReaderControl IsNot Nothing) Then
-            Call PrimaryButton.PerformClick()
+            Call StopReadingButton.PerformClick()
         End If
 
         Using _reportDlg As New frmAssociations
@@ -157,7 +157,7 @@ Partial Public Class frmMain
         FooterLabel.Visible = (If(FooterLabel.Visible, 1, 0) = ResourceBlob.ReadInt32(3196))
     End Sub
 
-    Private Sub LoadWarehouse(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecondButton.Click
+    Private Sub LoadWarehouse(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartReadingButton.Click
         ' Product state and shelf pictures are cleared before reading starts, so no image from an
         ' earlier session remains.
         Call _warehouse.Clear()
@@ -179,8 +179,8 @@ Partial Public Class frmMain
 
         Call ReaderControl.StartInventory(ResourceBlob.ReadInt32(3232))
         DetailLabel.Text = ResourceStrings.ReadString(5126)
-        SecondButton.Enabled = (ResourceBlob.ReadInt32(3236) <> 0)
-        PrimaryButton.Enabled = (ResourceBlob.ReadInt32(3240) <> 0)
+        StartReadingButton.Enabled = (ResourceBlob.ReadInt32(3236) <> 0)
+        StopReadingButton.Enabled = (ResourceBlob.ReadInt32(3240) <> 0)
     End Sub
 #End Region
 
