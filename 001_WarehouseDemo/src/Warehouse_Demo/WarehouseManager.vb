@@ -167,7 +167,7 @@ Public Class WarehouseManager
             Try
                 ' A zero timeout polls the exit signal without blocking, so exit is checked on
                 ' every pass.
-                If CType(Me, System.Threading.WaitHandle).WaitOne(0, False) Then
+                If Me.WaitOne(0, False) Then
                     ' Exit signaled.
                     Exiting = True
                 Else

@@ -115,7 +115,7 @@ Public Class frmAssociations
         ' The same button starts a read when the reader is free and cancels it when busy. Clearing
         ' the UID box also disables the association panel through TextChanged.
         If Not mRdrCtrl.IsInventoryRunning Then
-            Dim bStarted As Boolean = mRdrCtrl.StartInventory(0, My.Settings.ReaderMode, My.Settings.ReadTagsTimeoutMS)
+            mRdrCtrl.StartInventory(0, My.Settings.ReaderMode, My.Settings.ReadTagsTimeoutMS)
             ReadTagButton.Text = "Read Tag"
         Else
             TagUidTextBox.Text = ""
@@ -142,7 +142,7 @@ Public Class frmAssociations
 
     Private Sub lsvTagList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TagListView.SelectedIndexChanged
         AssociatePanel.Enabled = True
-        Dim bFocused As Boolean = DescriptionTextBox.Focus()
+        DescriptionTextBox.Focus()
         ' Items added by RefresTagListView never get an image, so ImageIndex is -1 for any
         ' selected item here. Updating is UpdateButton's job, so the Associate caption stays.
         If TagListView.SelectedItems.Count > 0 AndAlso TagListView.SelectedItems(0).ImageIndex = -1 Then
@@ -180,21 +180,21 @@ Public Class frmAssociations
                 RefresTagListView()
             End If
         Else
-            Dim res As DialogResult = MessageBox.Show("Please read a tag and open the container association dialog", _
+            MessageBox.Show("Please read a tag and open the container association dialog", _
                                           "No Tag Selected", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
     End Sub
 
     Private Sub btnUpdate_Click(sender As Object, e As EventArgs) Handles UpdateButton.Click
         If DescriptionTextBox.Text = "" Then
-            Dim Response As DialogResult = MessageBox.Show("Please provide a description for tagged containers", _
+            MessageBox.Show("Please provide a description for tagged containers", _
                                             "Container Description", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End If
         ' A UID is accepted only when its length equals one of the two SGTIN-96 lengths. The box's
         ' MaxLength of 32 caps what can be typed.
         If (TagUidTextBox.TextLength <> TagAssociation.SGTIN96_EPC_LEN) AndAlso (TagUidTextBox.TextLength <> TagAssociation.SGTIN96_TID_LEN) Then
-            Dim Response As DialogResult = MessageBox.Show("Please read a tag prior to attempting to associate one", _
+            MessageBox.Show("Please read a tag prior to attempting to associate one", _
                                                            "Tag Required", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End If
@@ -204,7 +204,7 @@ Public Class frmAssociations
         ta.Description = DescriptionTextBox.Text
 
         If Not mDBMgr.UpdateTagAssociation(ta) Then
-            Dim Response As DialogResult = MessageBox.Show("Tag association update failed, please try again", _
+            MessageBox.Show("Tag association update failed, please try again", _
                                           "Tag Association Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             RefresTagListView()
@@ -213,7 +213,7 @@ Public Class frmAssociations
 
     Private Sub btnAssociate_Click(sender As Object, e As EventArgs) Handles AssociateButton.Click
         If DescriptionTextBox.Text = "" Then
-            Dim Response As DialogResult = MessageBox.Show("Please provide a description for tagged containers", _
+            MessageBox.Show("Please provide a description for tagged containers", _
                                             "Container Description", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End If
@@ -228,7 +228,7 @@ Public Class frmAssociations
         ta.Description = DescriptionTextBox.Text
 
         If Not mDBMgr.AddAssociation(ta) Then
-            Dim Response As DialogResult = MessageBox.Show("Tag association failed, please try again", _
+            MessageBox.Show("Tag association failed, please try again", _
                                           "Tag Association Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             Dim li As New ListViewItem(ta.TagUID)

@@ -54,26 +54,26 @@ Partial Public Class frmMain
             Call DetailLabel.Refresh()
 
             If (ReaderControl.IsConnected()) Then
-                Dim _stopped As Boolean = ReaderControl.Disconnect(ResourceBlob.ReadInt32(3128))
+                ReaderControl.Disconnect(ResourceBlob.ReadInt32(3128))
                 ReaderControl = Nothing
             Else
                 ' If Disconnect throws here, the error is ignored and ReaderControl stays set.
                 Try
-                    Dim _stoppedAnyway As Boolean = ReaderControl.Disconnect(ResourceBlob.ReadInt32(3132))
+                    ReaderControl.Disconnect(ResourceBlob.ReadInt32(3132))
                     ReaderControl = Nothing
                 Catch ex As Exception
                 End Try
             End If
 
             If (_warehouse IsNot Nothing) Then
-                Dim _warehouseStopped As Boolean = _warehouse.Shutdown(ResourceBlob.ReadInt32(3136))
+                _warehouse.Shutdown(ResourceBlob.ReadInt32(3136))
             End If
             StartReadingButton.Enabled = (ResourceBlob.ReadInt32(3140) <> 0)
             StopReadingButton.Enabled = (ResourceBlob.ReadInt32(3144) <> 0)
         Catch ex As Exception
             ' Any other failure during disconnect is reported in a message box and leaves the
             ' buttons unchanged.
-            Dim _res As MsgBoxResult = MsgBox(ex.Message, CType(ResourceBlob.ReadInt32(3148), MsgBoxStyle))
+            MsgBox(ex.Message, CType(ResourceBlob.ReadInt32(3148), MsgBoxStyle))
         End Try
     End Sub
 
@@ -88,7 +88,7 @@ Partial Public Class frmMain
                 Dim args(1) As Object
                 args(0) = sender
                 args(1) = tagsRead
-                Dim o As IAsyncResult = Me.BeginInvoke(d, args)
+                Me.BeginInvoke(d, args)
                 Return
             End If
             ' Works on a private copy, so the loop below never iterates the list object that was
@@ -134,7 +134,7 @@ Partial Public Class frmMain
         Try
             CountLabel.Text = ResourceStrings.ReadString(4304)
         Catch ex As Exception
-            Dim res As MsgBoxResult = MsgBox(ex.Message, CType(ResourceBlob.ReadInt32(3192), MsgBoxStyle))
+            MsgBox(ex.Message, CType(ResourceBlob.ReadInt32(3192), MsgBoxStyle))
         End Try
     End Sub
 
@@ -164,7 +164,7 @@ Partial Public Class frmMain
         Call ClearShelves()
         Call _warehouse.Start()
         If (ReaderControl Is Nothing) Then
-            Dim _initialized As Boolean = InitReader()
+            InitReader()
         End If
 
         If (Not ReaderControl.IsConnected()) Then
@@ -239,7 +239,7 @@ Partial Public Class frmMain
             _args(0) = bag
             _args(1) = [oldPosition]
             _args(2) = newPosition
-            Dim _p As IAsyncResult = Me.BeginInvoke(_d, _args)
+            Me.BeginInvoke(_d, _args)
         Else
             ' The old box is cleared before the new one is set. When old and new positions are
             ' equal, the picture stays shown. Positions with no picture box are ignored.

@@ -14,7 +14,7 @@ Partial Public Class frmSpeedway
 
     Private Sub HandleTagsRead(ByVal sender As LLRPControl, ByVal tags As List(Of LLRPControl.TagActivity)) Handles Reader.TagsRead
         If (Me.InvokeRequired) Then
-            Dim result As IAsyncResult = Me.BeginInvoke(New LLRPControl.RFIDTagsReadDelegate(AddressOf HandleTagsRead), sender, tags)
+            Me.BeginInvoke(New LLRPControl.RFIDTagsReadDelegate(AddressOf HandleTagsRead), sender, tags)
         Else
             ' The list is cleared before the null check, so a call with Nothing only empties it
             ' and does not restart the timer. Every batch restarts the one-shot five-second timer,
@@ -25,7 +25,7 @@ Partial Public Class frmSpeedway
             End If
             Dim tagInfo As LLRPControl.TagActivity
             For Each tagInfo In tags
-                Dim index As Integer = ResultsListBox.Items.Add(tagInfo.EPCTag.ToString())
+                ResultsListBox.Items.Add(tagInfo.EPCTag.ToString())
             Next
             ' Set timer to clear the list after a pause
             _pollTimer.Change(5000, Timeout.Infinite)
@@ -88,7 +88,7 @@ Partial Public Class frmSpeedway
         End If
 
         If (Reader.IsConnected) Then
-            Dim disconnected As Boolean = Reader.Disconnect()
+            Reader.Disconnect()
             ConnectButton.Text = "Connect"
         Else
             ' The powers are saved before Connect, so they persist even if connecting throws. CDbl
@@ -122,7 +122,7 @@ Partial Public Class frmSpeedway
         ' This runs on a thread-pool thread as the timer callback. Stopping the timer keeps it
         ' one-shot, and the list is cleared through BeginInvoke because controls must be touched
         ' on the UI thread.
-        Dim bol_blink As Boolean = _pollTimer.Change(Timeout.Infinite, Timeout.Infinite)
+        _pollTimer.Change(Timeout.Infinite, Timeout.Infinite)
 
         Me.BeginInvoke(New LLRPControl.RFIDTagsReadDelegate(AddressOf HandleTagsRead), Nothing, Nothing)
 

@@ -38,7 +38,7 @@ Partial Public Class frmSpeedway
     Private Sub OnStopClicked(ByVal sender As Object, ByVal e As EventArgs) Handles StopButton.Click
         Dim wasDisconnected As Boolean = (Reader.IsConnected = False)
         If wasDisconnected Then
-            Dim connected As Boolean = Reader.Connect(3000)
+            Reader.Connect(3000)
         End If
         Reader.StopInventory()
         If wasDisconnected Then
@@ -83,9 +83,9 @@ Partial Public Class frmSpeedway
     Private Sub OnReadStatusClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ReadStatusButton.Click
         Dim wasDisconnected As Boolean = (Reader.IsConnected = False)
         If wasDisconnected Then
-            Dim connected As Boolean = Reader.Connect(3000)
+            Reader.Connect(3000)
         End If
-        Dim status As Boolean = Reader.StopInventory()
+        Reader.StopInventory()
         If wasDisconnected Then
             Reader.Disconnect(3000)
         End If
