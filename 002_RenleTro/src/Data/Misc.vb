@@ -59,7 +59,7 @@ Public Module Misc
                 If CStr(r("IsKey")) = "True" AndAlso r("DataType") Is GetType(Integer) Then
                     param.DbType = DbType.Int32
                 End If
-                Dim discard As Integer = DestinationCmd.Parameters.Add(param)
+                DestinationCmd.Parameters.Add(param)
 
                 ' Both lists follow schema order, so each column name pairs with its parameter.
                 DestinationSql.Add(ColName)
@@ -101,7 +101,7 @@ Public Module Misc
                         End If
                         p.Value = Value
                     Next
-                    Dim affected As Integer = DestinationCmd.ExecuteNonQuery()
+                    DestinationCmd.ExecuteNonQuery()
                 End While
 
                 Tx.Commit()
