@@ -43,7 +43,7 @@ Public Class frmAssociations
             Exit Sub
         End If
 
-        RefresTagListView()
+        RefreshTagListView()
         mRdrCtrl = New LLRPControl(My.Settings.IPAddress)
         mRdrCtrl.Connect()
         mRdrCtrl.StartInventory(0, My.Settings.ReaderMode, My.Settings.ReadTagsTimeoutMS)
@@ -128,7 +128,7 @@ Public Class frmAssociations
     ''' The list is rebuilt from the database each time, and mTagAssociations is replaced.
     ''' ItemActivate looks up entries in it by item text, so both must come from the same load.
     ''' </summary>
-    Private Sub RefresTagListView()
+    Private Sub RefreshTagListView()
         TagListView.Items.Clear()
         mTagAssociations = mDBMgr.GetTagAssociationList()
 
@@ -143,7 +143,7 @@ Public Class frmAssociations
     Private Sub lsvTagList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TagListView.SelectedIndexChanged
         AssociatePanel.Enabled = True
         DescriptionTextBox.Focus()
-        ' Items added by RefresTagListView never get an image, so ImageIndex is -1 for any
+        ' Items added by RefreshTagListView never get an image, so ImageIndex is -1 for any
         ' selected item here. Updating is UpdateButton's job, so the Associate caption stays.
         If TagListView.SelectedItems.Count > 0 AndAlso TagListView.SelectedItems(0).ImageIndex = -1 Then
             DisassociateButton.Enabled = True
@@ -155,7 +155,7 @@ Public Class frmAssociations
 
         If TagListView.SelectedItems.Count = 1 Then
             UpdateButton.Visible = True
-            ' The key is the item text, which RefresTagListView sets to the TagUID used as the
+            ' The key is the item text, which RefreshTagListView sets to the TagUID used as the
             ' SortedList key.
             tagAssociation = mTagAssociations(TagListView.SelectedItems(0).Text)
             TagUidTextBox.Text = tagAssociation.TagUID
@@ -177,7 +177,7 @@ Public Class frmAssociations
                 ' The association is deleted by the item text, which is the TagUID, and the list
                 ' is then reloaded from the database.
                 mDBMgr.DeleteTagAssociation(TagListView.Items(nIndex).Text)
-                RefresTagListView()
+                RefreshTagListView()
             End If
         Else
             MessageBox.Show("Please read a tag and open the container association dialog", _
@@ -207,7 +207,7 @@ Public Class frmAssociations
             MessageBox.Show("Tag association update failed, please try again", _
                                           "Tag Association Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
-            RefresTagListView()
+            RefreshTagListView()
         End If
     End Sub
 
@@ -233,7 +233,7 @@ Public Class frmAssociations
         Else
             Dim li As New ListViewItem(ta.TagUID)
             li.Name = ta.TagUID
-            RefresTagListView()
+            RefreshTagListView()
         End If
     End Sub
 

@@ -143,8 +143,8 @@ Partial Public Class frmMain
             Call StopReadingButton.PerformClick()
         End If
 
-        Using _reportDlg As New frmAssociations
-            Call _reportDlg.ShowDialog()
+        Using _associationsDlg As New frmAssociations
+            Call _associationsDlg.ShowDialog()
         End Using
 
         ' As after reader setup, the list is replaced only when the database is open.
