@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports Mono.Data.Sqlite
 Imports Warehouse_Demo
 
-''' <summary>The tag association dialog (issue 7) as frmMain opens it: a tag database made from the
+''' <summary>The tag association dialog as frmMain opens it: a tag database made from the
 ''' schema, the reader stand-in, and frmAssociations shown and driven through its controls.</summary>
 Public Class AssociationsTests
     Implements IDisposable
